@@ -1,0 +1,12 @@
+Option Compare Text
+
+Public Class _UnitFrameWaitForProcess
+    Public Sub New()
+        InitializeComponent()
+        Dim imgPath As String
+        imgPath = System.IO.Path.Combine(Application.StartupPath & "\picture", "ajax-loader.gif")
+        ' flg is Shared, so creating any panel resets it everywhere.
+        flg = False
+    End Sub
+    Public Shared flg As Boolean
+End Class
