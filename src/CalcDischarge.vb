@@ -1881,7 +1881,7 @@ Public Class CalcDischarge
                     ' flagged in column 0 only takes WorkCarryValueList(1, 0), the ○× pattern.
                     For Col = 0 To UBound(ExternalForceColDataArray)
 
-                        If ExternalForceColDataArray(Col).Flag(Row) Then
+                        If ExternalForceColDataArray(Col).Cell(Row) Then
                             ExternalForceFlagArray(Col) = 1
                         End If
                     Next

@@ -4,10 +4,10 @@ Imports System.Runtime.InteropServices
 
 Imports Block
 Imports CalcDischarge
-Imports ChoiceFactorGrid
+Imports Elvira.ChoiceFactorGrid
 Imports Measure
 Imports UnitErrorMessage
-Imports UnitFormDebug
+Imports Elvira.UnitFormDebug
 
 Public Class FrameChoiceFactor
     ''' <summary>
@@ -283,6 +283,28 @@ Public Class FrameChoiceFactor
 
         Me.InitializeDragFactors()
     End Sub
+
+    Private Sub BlockGridOnMouseDown(ByVal sender As Object, ByVal e As MouseEventArgs)
+        Me.FLeftMouseDown = (e.Button = Windows.Forms.MouseButtons.Left)
+        If Me.FLeftMouseDown Then Me.mouseDownPoint = e.Location
+    End Sub
+
+    Private Sub ChoicedGridOnMouseDown(ByVal sender As Object, ByVal e As MouseEventArgs)
+        If Not ChoicedDisableGridOnMouseDown(sender, e) OrElse e.Button <> Windows.Forms.MouseButtons.Left Then Exit Sub
+        Dim Grid As TChoicedFactorGrid = CType(sender, TChoicedFactorGrid)
+        Me.FIsDraggingColumnIndex = Grid.CurrentCell.ColumnIndex
+        Me.FIsDraggingRowIndex = Grid.CurrentCell.RowIndex
+        Me.mouseDownPoint = e.Location
+    End Sub
+
+    Private Function ChoicedDisableGridOnMouseDown(ByVal sender As Object, ByVal e As MouseEventArgs) As Boolean
+        Dim Grid As TChoicedFactorGrid = CType(sender, TChoicedFactorGrid)
+        Dim info As DataGridView.HitTestInfo = Grid.HitTest(e.X, e.Y)
+        If info.ColumnIndex < 0 OrElse info.RowIndex < 0 Then Return False
+        Grid.CurrentCell = Grid(info.ColumnIndex, info.RowIndex)
+        Me.FPropertyGrid.SetFactor(Grid.SelectedFactor)
+        Return True
+    End Function
 
     Private Sub BtnAddFactorClick(ByVal sender As Object)
         Dim BlockFactor As TFactor = Me.GetBlockPanel.Grid.SelectedFactor

@@ -72,7 +72,6 @@ Partial Public Class FrameSelectOptionDetail
     ''' Win32True lets it repaint again. After repainting is turned back on, the window must still
     ''' be invalidated before it shows the changes.
     ''' </summary>
-    Public Const WM_SETREDRAW As Integer = &HB      '再描画を設定
     Public Const Win32False As Integer = 0 'FALSE =0;
     Public Const Win32True As Integer = 1 ' TRUE = 1;
 #End Region

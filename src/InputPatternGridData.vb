@@ -1094,7 +1094,7 @@ Public Class InputPatternGridData
                 ' into a part ending at zero and the remainder.
                 If TempGridValue(j, 3) * TempGridValue(j - 1, 3) < 0.0# Then
                     'The Speed is just cross the 0
-                    Dim PrevSpeed As Double = TempGridValue(j - ERROR_AMP_100, 2)
+                    Dim PrevSpeed As Double = TempGridValue(j - 1, 2)
                     Dim NextSpeed As Double = TempGridValue(j, 2)
                     Dim Time As Double = TempGridValue(j, 1)
 

@@ -945,7 +945,7 @@ Public Class PrintData
 					maxcol = GridData.GetColCount()
 
 					For col = 0 To Grid.ExternalForceGridData.Cols.Count - 1
-						If Grid.ExternalForceGridData.Item(col)(row) = True Then
+						If Grid.ExternalForceGridData.Col(col)(row) = True Then
 							StrList("Value" & (maxcol + col).ToString()) = buf
 							StrList("CheckValue" & (maxcol + col).ToString()) = "1"
 						Else

@@ -58,7 +58,7 @@ Public Module UnitChartDraw
         Public Sub New(ByVal capacity As Integer)
             ReDim _TChartPointList(capacity)
         End Sub
-        Default Public Property This(ByVal index As Integer) As TChartPoint
+        Default Public Property Item(ByVal index As Integer) As TChartPoint
             Get
                 Return _TChartPointList(index)
             End Get
@@ -120,7 +120,7 @@ Public Module UnitChartDraw
 
         If Not IsNothing(FDriverPatternPointList) Then
             For I = FDriverPatternPointList.Low To FDriverPatternPointList.High
-                Point = FDriverPatternPointList.This(I)
+                Point = FDriverPatternPointList.Item(I)
 
                 If MaxY < Point.Y Then MaxY = Point.Y
                 If MinY > Point.Y Then MinY = Point.Y
@@ -139,7 +139,7 @@ Public Module UnitChartDraw
         If Point.X = 0 Then
             ChartSpeed.ChartAreas(0).AxisX.Maximum = 1
         Else
-            ChartSpeed.ChartAreas(0).AxisX.Maximum = FDriverPatternPointList.This(FDriverPatternPointList.High).X
+            ChartSpeed.ChartAreas(0).AxisX.Maximum = FDriverPatternPointList.Item(FDriverPatternPointList.High).X
         End If
 
         Dim FontName As String = Utility.TUserLanguage.FontName

@@ -119,7 +119,7 @@ Public Class Utility
     Function ReadString(Section As String, Ident As String, Dflt As String) As String
     Sub WriteInteger(Section As String, Ident As String, Value As Long)
     Sub WriteString(Section As String, Ident As String, Value As String)
-    Function [Get]() As TMemIniFile
+    Function Get_() As TMemIniFile
   End Interface
 
   Public Class TIniFileImpl
@@ -129,8 +129,8 @@ Public Class Utility
     Public Sub New(Filename As String)
       FiniFile = New TMemIniFile(Filename)
     End Sub
-    Function [Get]() As TMemIniFile Implements IIniFile.Get
-      [Get] = FiniFile
+    Function Get_() As TMemIniFile Implements IIniFile.Get_
+      Get_ = FiniFile
     End Function
     Function ReadInteger(Section As String, Ident As String, Dflt As Long) As Long Implements IIniFile.ReadInteger
       Return FiniFile.ReadInteger(Section, Ident, Dflt)
@@ -718,6 +718,10 @@ L0:
       Init(ThousandSeparator, DecimalSeparator, IniFile)
     End Sub
 
+    Sub MakeSettings()
+      FInputFormater = New TSettingFormater(FThousandSeparator, FDecimalSeparator, MAX_PREC)
+      FOutputFormater = New TSettingFormater(FThousandSeparator, FDecimalSeparator, FPrec)
+    End Sub
     Shared Sub Init(ThousandSeparator As Char, DecimalSeparator As Char, IniFile As IIniFile)
       FFormater = New TFormater(ThousandSeparator, DecimalSeparator, LoadPrec(IniFile))
       FFormater.MakeSettings()
@@ -820,10 +824,10 @@ L0:
       Build = ABuild
       StringVersion = AStringVersion
     End Sub
-    Shared Function [Get]() As TApplicationVersionInfo
+    Shared Function Get_() As TApplicationVersionInfo
       Dim V As System.Diagnostics.FileVersionInfo
-      V = System.Diagnostics.Process.GetCurrentProcess().MainModule.FileVersionInfo
-      [Get] = New TApplicationVersionInfo(
+      V = System.Diagnostics.FileVersionInfo.GetVersionInfo(Application.ExecutablePath)
+      Get_ = New TApplicationVersionInfo(
         V.FileMajorPart,
         V.FileMinorPart,
         V.FilePrivatePart,

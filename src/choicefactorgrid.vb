@@ -7,7 +7,7 @@ Imports Elvira.Block
 Imports Elvira.InputData
 Imports Elvira.Utility
 Imports Elvira.UnitErrorMessage
-Imports Elvira.Unit_Const
+Imports Elvira.XML_CONST
 Imports Elvira.Measure
 
 Imports System.Drawing
@@ -19,6 +19,9 @@ Imports Elvira.CalcDischarge
 
 Public Class ChoiceFactorGrid
     Inherits DataGrid
+    Public Enum TErrorEnum
+        ERROR_NONE = 0
+    End Enum
     ''' <summary>
     ''' Cap on external-force items, enforced by InsertFactor.
     ''' </summary>
