@@ -89,10 +89,7 @@ Partial Public Class TFrameChoiceMotor
     'Option更新時のSQL判定用配列
     Private TMotorSearchArray() As TMotorSearchRecord
     Public Query As TADOQuery
-    ''' <summary>
-    ''' Declared without New, so it holds Nothing until assigned.
-    ''' </summary>
-    Private FMotorFunctionList As ArrayList
+    Private FMotorFunctionList As New ArrayList
 
     Private FMotor As TMotor
     Private FMotorGrid As TMotorGrid
@@ -109,15 +106,12 @@ Partial Public Class TFrameChoiceMotor
     Private FUpdateSearchComboBox As Boolean
     Private FDisplayCondition As TDisplayCondition
     Private FCustomDisplayCondition As TDisplayCondition
-    ''' <summary>
-    ''' Holds Nothing until it is sized with ReDim or assigned.
-    ''' </summary>
-    Private FDefaultDisplayCondition() As TDisplayCondition
+    Private FDefaultDisplayCondition(3) As TDisplayCondition
     ''' <summary>
     ''' This has the same record type as TMotorSearchArray above. The two names differ only by the F
     ''' prefix, so check which one a change touches.
     ''' </summary>
-    Private FMotorSearchArray() As TMotorSearchRecord
+    Private FMotorSearchArray(10) As TMotorSearchRecord
     Private FMotorSearchHash As TMotorSearchHash
 
     '現在選択されている、エンコーダー分解能、電源電圧、減速比の文字列
@@ -149,9 +143,9 @@ Partial Public Class TFrameChoiceMotor
     Private FLabelParts As String
 
     'モーターのパラメーター値から現在のパラメータリストへのキー値
-    Private ParametersList As Dictionary(Of String, String)
+    Private ParametersList As New Dictionary(Of String, String)
     ''' <summary>
-    ''' Like ParametersList, this holds Nothing until it is created.
+    ''' This holds Nothing until it is created.
     ''' </summary>
     Private ParametersListTest As Dictionary(Of String, String)
 
