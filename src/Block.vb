@@ -2187,29 +2187,28 @@ Public Class Block
             ' The motor gets its own block with ID -1, outside the manager's list, with no input
             ' docking and a rolling output. That block has no query object, so its factor list
             ' cannot be loaded from the database.
-            MyBase.New(-1, "motor", New TBlock(-1, "", CarryValue.TBehavior.tbNone, CarryValue.TBehavior.tbRolling, "", Nothing, ""), Utility.TUserLanguage.ImageDir() + "picture\\" + "00GV2.jpg", Utility.TUserLanguage.ImageDir() + "picture\\" + "00GV2-on.jpg", Utility.TUserLanguage.ImageDir() + "picture\\" + "00-drag.jpg", False, "", Query, False)
+            MyBase.New(-1, "motor", New TBlock(-1, "", CarryValue.TBehavior.tbNone, CarryValue.TBehavior.tbRolling, "", Nothing, ""), Utility.TUserLanguage.ImageDir() + "picture/" + "00GV2.jpg", Utility.TUserLanguage.ImageDir() + "picture/" + "00GV2-on.jpg", Utility.TUserLanguage.ImageDir() + "picture/" + "00-drag.jpg", False, "", Query, False)
 
             Dim ImageDir As String = Utility.TUserLanguage.ImageDir()
 
-            ' VB does not escape backslashes, so "picture\\" holds two of them, and Windows path
-            ' handling accepts the doubled separator. The base constructor's cached pictures are
+            ' The base constructor's cached pictures are
             ' replaced below by images read directly with Image.FromFile. That call throws when a
             ' file is missing, so every file named here must exist for the motor to be created.
-            FImageFile = ImageDir + "picture\\" + "00.jpg"
-            FSelectedImageFile = ImageDir + "picture\\" + "00-on.jpg"
-            FDragedImageFile = ImageDir + "picture\\" + "00-drag.jpg"
-            FGearImageFile = ImageDir + "picture\\" + "0.jpg"
-            FGearSelectedImageFile = ImageDir + "picture\\" + "0-on.jpg"
-            FDragedGearImageFile = ImageDir + "picture\\" + "0-drag.jpg"
+            FImageFile = ImageDir + "picture/" + "00.jpg"
+            FSelectedImageFile = ImageDir + "picture/" + "00-on.jpg"
+            FDragedImageFile = ImageDir + "picture/" + "00-drag.jpg"
+            FGearImageFile = ImageDir + "picture/" + "0.jpg"
+            FGearSelectedImageFile = ImageDir + "picture/" + "0-on.jpg"
+            FDragedGearImageFile = ImageDir + "picture/" + "0-drag.jpg"
             ' With product type BRUSHLESS (2), the normal, selected and gear images switch to the
             ' GV2 set and the dragged gear image to 00GV2-on.jpg. The dragged normal image stays
             ' 00-drag.jpg.
             If FormMain.intProductType = BRUSHLESS Then
-                FImageFile = ImageDir + "picture\\" + "00GV2.jpg"
-                FSelectedImageFile = ImageDir + "picture\\" + "00GV2-on.jpg"
-                FGearImageFile = ImageDir + "picture\\" + "00GV2.jpg"
-                FGearSelectedImageFile = ImageDir + "picture\\" + "00GV2-on.jpg"
-                FDragedGearImageFile = ImageDir + "picture\\" + "00GV2-on.jpg"
+                FImageFile = ImageDir + "picture/" + "00GV2.jpg"
+                FSelectedImageFile = ImageDir + "picture/" + "00GV2-on.jpg"
+                FGearImageFile = ImageDir + "picture/" + "00GV2.jpg"
+                FGearSelectedImageFile = ImageDir + "picture/" + "00GV2-on.jpg"
+                FDragedGearImageFile = ImageDir + "picture/" + "00GV2-on.jpg"
             End If
             FPicture = Drawing.Image.FromFile(FImageFile)
             FSelectedPicture = Drawing.Image.FromFile(FSelectedImageFile)
@@ -2217,22 +2216,22 @@ Public Class Block
             FGearPicture = Drawing.Image.FromFile(FGearImageFile)
             FSelectedGearPicture = Drawing.Image.FromFile(FGearSelectedImageFile)
             FDragedGearPicture = Drawing.Image.FromFile(FDragedGearImageFile)
-            GPImageFile = ImageDir + "picture\\" + "00GP.jpg"
-            SelectedGPImageFile = ImageDir + "picture\\" + "00GP-on.jpg"
-            GVImageFile = ImageDir + "picture\\" + "00GV.jpg"
-            SelectedGVImageFile = ImageDir + "picture\\" + "00GV-on.jpg"
-            GV2ImageFile = ImageDir + "picture\\" + "00GV2.jpg"
-            SelectedGV2ImageFile = ImageDir + "picture\\" + "00GV2-on.jpg"
-            KVImageFile = ImageDir + "picture\\" + "00KV.jpg"
-            SelectedKVImageFile = ImageDir + "picture\\" + "00KV-on.jpg"
-            FGPPicture = Drawing.Image.FromFile(ImageDir + "picture\\" + "00GP.jpg")
-            FGPSelectedPicture = Drawing.Image.FromFile(ImageDir + "picture\\" + "00GP-on.jpg")
-            FGVPicture = Drawing.Image.FromFile(ImageDir + "picture\\" + "00GV.jpg")
-            FGVSelectedPicture = Drawing.Image.FromFile(ImageDir + "picture\\" + "00GV-on.jpg")
-            FGV2Picture = Drawing.Image.FromFile(ImageDir + "picture\\" + "00GV2.jpg")
-            FGV2SelectedPicture = Drawing.Image.FromFile(ImageDir + "picture\\" + "00GV2-on.jpg")
-            FKVPicture = Drawing.Image.FromFile(ImageDir + "picture\\" + "00KV.jpg")
-            FKVSelectedPicture = Drawing.Image.FromFile(ImageDir + "picture\\" + "00KV-on.jpg")
+            GPImageFile = ImageDir + "picture/" + "00GP.jpg"
+            SelectedGPImageFile = ImageDir + "picture/" + "00GP-on.jpg"
+            GVImageFile = ImageDir + "picture/" + "00GV.jpg"
+            SelectedGVImageFile = ImageDir + "picture/" + "00GV-on.jpg"
+            GV2ImageFile = ImageDir + "picture/" + "00GV2.jpg"
+            SelectedGV2ImageFile = ImageDir + "picture/" + "00GV2-on.jpg"
+            KVImageFile = ImageDir + "picture/" + "00KV.jpg"
+            SelectedKVImageFile = ImageDir + "picture/" + "00KV-on.jpg"
+            FGPPicture = Drawing.Image.FromFile(ImageDir + "picture/" + "00GP.jpg")
+            FGPSelectedPicture = Drawing.Image.FromFile(ImageDir + "picture/" + "00GP-on.jpg")
+            FGVPicture = Drawing.Image.FromFile(ImageDir + "picture/" + "00GV.jpg")
+            FGVSelectedPicture = Drawing.Image.FromFile(ImageDir + "picture/" + "00GV-on.jpg")
+            FGV2Picture = Drawing.Image.FromFile(ImageDir + "picture/" + "00GV2.jpg")
+            FGV2SelectedPicture = Drawing.Image.FromFile(ImageDir + "picture/" + "00GV2-on.jpg")
+            FKVPicture = Drawing.Image.FromFile(ImageDir + "picture/" + "00KV.jpg")
+            FKVSelectedPicture = Drawing.Image.FromFile(ImageDir + "picture/" + "00KV-on.jpg")
             ' InitInputData reads the input list of factor 10 and throws on any plain input whose
             ' ID is not 1, 79, 94, 96 or 110.
             InitInputData()

@@ -45,10 +45,6 @@ Public Class FrameChoiceFactor
     '左ボタン
     Private FLeftMouseDown As Boolean
 
-    <DllImport("uxtheme.dll", EntryPoint:="SetWindowTheme")> _
-    Private Shared Function SetWindowTheme(ByVal hwnd As System.IntPtr, ByVal subAppName As String, ByVal subIdList As String) As Integer
-    End Function
-    Public Declare Function SystemParametersInfo Lib "user32" Alias "SystemParametersInfoA" (ByVal uAction As Integer, ByVal uParam As Integer, ByVal lpFilename As Boolean, ByVal fuWinIni As Integer) As Integer
     Const SPI_SETKEYBOARDCUES = 4107
     Const SPIF_UPDATEINIFILE = 1
     Const SPIF_SENDWININICHANGE = 2
@@ -866,7 +862,7 @@ Public Class FrameChoiceFactor
     Public Sub SetWindowTheme()
         ' Reading Handle creates the tab control's window if needed; the theme call applies to
         ' that window only.
-        SetWindowTheme(TabControlBlock.Handle, "", "")
+        UxTheme.SetWindowTheme(TabControlBlock.Handle, "", "")
     End Sub
 
     Public Sub SetDefaultTabFocus()

@@ -81,8 +81,6 @@ Partial Public Class FrameSelectOptionDetail
     '--------------------------------------------------------
     ' Win32API関数定義
     '--------------------------------------------------------
-    Declare Auto Function SendMessage Lib "user32.dll" (
-        ByVal hWnd As IntPtr, ByVal msg As Int32, ByVal wParam As Int32, ByVal lParam As Int32) As IntPtr
 #End Region
 
 #Region "Public変数定義"

@@ -9,13 +9,6 @@ Public Class TSpecialFolder
     Private Const S_OK = 0
     Private Const S_FALSE = 1
     Private Const E_INVALIDARG = &H80070057
-    Private Declare Function SHGetFolderPath Lib "shfolder.dll" Alias "SHGetFolderPathA" _
-                                                (ByVal hwndOwner As Integer, _
-                                                 ByVal nFolder As Integer, _
-                                                 ByVal hToken As Integer, _
-                                                 ByVal dwReserved As Integer, _
-                                                 ByVal lpszPath As System.Text.StringBuilder) As Integer
-
     Private Declare Function GetTempPath Lib "kernel32" Alias "GetTempPathA" ( _
         ByVal nBufferLength As Integer, _
         <MarshalAs(UnmanagedType.VBByRefStr)> _
@@ -56,9 +49,9 @@ Public Class TSpecialFolder
     End Function
 
     Public Shared Function GetCustomFactor() As String
-        ' The returned path ends with a backslash so a file name can be appended directly, and
+        ' The returned path ends with a slash so a file name can be appended directly, and
         ' CreateDirectory leaves an existing folder as it is.
-        Dim dirname As String = GetSoftwareData() & "\custom_factor\"
+        Dim dirname As String = GetSoftwareData() & "/custom_factor/"
         System.IO.Directory.CreateDirectory(dirname)
         Return dirname
     End Function

@@ -111,7 +111,7 @@ Public Class Utility
       Dim f As String
       ' The file name follows the executable's, so App.exe uses App.ini in the chosen folder.
       f = System.IO.Path.GetFileNameWithoutExtension(System.Windows.Forms.Application.ExecutablePath) & ".ini"
-      GetFileName = Dir + "\" + f
+      GetFileName = Dir + "/" + f
     End Function
   End Class
   Public Interface IIniFile
@@ -147,40 +147,11 @@ Public Class Utility
   End Class
 
   ''' <summary>
-  ''' Reads and writes go straight to the file through the Windows profile API; nothing is held in
+  ''' Reads and writes go straight to the file through the profile API; nothing is held in
   ''' memory, so there is nothing to flush.
   ''' </summary>
   Public Class TMemIniFile
     Private _FileName As String
-    <DllImport("KERNEL32.DLL")>
-    Private Shared Function WritePrivateProfileString(
-                                ByVal lpAppName As String,
-                                ByVal lpKeyName As String,
-                                ByVal lpString As String,
-                                ByVal lpFileName As String
-                                ) As Integer
-    End Function
-
-    <DllImport("KERNEL32.DLL", CharSet:=CharSet.Auto)>
-    Private Shared Function GetPrivateProfileString(
-                                ByVal lpAppName As String,
-                                ByVal lpKeyName As String,
-                                ByVal lpDefault As String,
-                                ByVal lpReturnedString As System.Text.StringBuilder,
-                                ByVal nSize As Integer,
-                                ByVal lpFileName As String
-                                ) As Integer
-    End Function
-
-    <DllImport("KERNEL32.DLL", CharSet:=CharSet.Auto)>
-    Private Shared Function GetPrivateProfileInt(
-                              ByVal lpAppName As String,
-                              ByVal lpKeyName As String,
-                              ByVal nDefault As Integer,
-                              ByVal lpFileName As String
-                              ) As Integer
-    End Function
-
     Public Sub New(FileName As String)
       _FileName = FileName
     End Sub
@@ -319,9 +290,6 @@ L0:
       End If
     End Function
 
-    Private Declare Function GetUserDefaultLCID Lib "KERNEL32" (
-    ) As Integer
-
     Shared Sub Load(IniFile As TMemIniFile)
       Dim Lang As Long
       Lang = IniFile.ReadInteger("UserLanguage", "UserLanguageType", -1)
@@ -374,16 +342,16 @@ L0:
 
     Shared Function ImageDir() As String
       Dim PictureDir As String = System.IO.Path.Combine(System.Windows.Forms.Application.StartupPath, "picture")
-      ' Paths end with a backslash so a file name can be appended directly; ultNone and any other
+      ' Paths end with a slash so a file name can be appended directly; ultNone and any other
       ' value use the English folder.
       If Get_Type() = TUserLanguageType.ultJapanese Then
-        ImageDir = System.IO.Path.Combine(PictureDir, "ja\")
+        ImageDir = System.IO.Path.Combine(PictureDir, "ja/")
       ElseIf Get_Type() = TUserLanguageType.ultEnglish Then
-        ImageDir = System.IO.Path.Combine(PictureDir, "en\")
+        ImageDir = System.IO.Path.Combine(PictureDir, "en/")
       ElseIf Get_Type() = TUserLanguageType.ultChinese Then
-        ImageDir = System.IO.Path.Combine(PictureDir, "cn\")
+        ImageDir = System.IO.Path.Combine(PictureDir, "cn/")
       Else
-        ImageDir = System.IO.Path.Combine(PictureDir, "en\")
+        ImageDir = System.IO.Path.Combine(PictureDir, "en/")
       End If
     End Function
 
