@@ -187,8 +187,9 @@ Public Class FrameChoiceFactor
             If .IsAttachable(Factor) Then
                 ' Each paste inserts a new clone, so CopiedFactor itself never enters the grid and
                 ' can be pasted again.
-                If .InsertFactor(Factor.Clone) Then
-                    Me.FPropertyGrid.SetFactor(Factor.Clone)
+                Factor = Factor.Clone
+                If .InsertFactor(Factor) Then
+                    Me.FPropertyGrid.SetFactor(Factor)
                 End If
             End If
         End With
