@@ -111,7 +111,7 @@ Public Class Utility
       Dim f As String
       ' The file name follows the executable's, so App.exe uses App.ini in the chosen folder.
       f = System.IO.Path.GetFileNameWithoutExtension(System.Windows.Forms.Application.ExecutablePath) & ".ini"
-      GetFileName = Dir + "/" + f
+      GetFileName = Dir + "\" + f
     End Function
   End Class
   Public Interface IIniFile

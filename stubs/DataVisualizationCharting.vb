@@ -169,16 +169,7 @@ Namespace Global.System.Windows.Forms.DataVisualization.Charting
       Invalidate()
     End Sub
 
-    ' Draws the chart whole into the bitmap, at targetBounds.
-    Public Shadows Sub DrawToBitmap(bitmap As Bitmap, targetBounds As Rectangle)
-      Using G As Graphics = Graphics.FromImage(bitmap)
-        G.SetClip(targetBounds)
-        G.TranslateTransform(targetBounds.X, targetBounds.Y)
-        G.Clear(BackColor)
-        Draw(G)
-      End Using
-    End Sub
-
+    ' Mono's DrawToBitmap paints through OnPaint too, so saved charts look as shown.
     Protected Overrides Sub OnPaint(e As PaintEventArgs)
       MyBase.OnPaint(e)
       Draw(e.Graphics)

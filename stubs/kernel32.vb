@@ -49,14 +49,13 @@ Public Module Kernel32
     Dim Lines As List(Of String) = ReadLines(lpFileName)
     Dim K As Integer
     Dim S As Integer = FindKey(Lines, lpAppName, lpKeyName, K)
-    Dim Line As String = lpKeyName & "=" & lpString
     If K >= 0 Then
-      Lines(K) = Line
+      Lines(K) = Lines(K).Substring(0, Lines(K).IndexOf("="c) + 1) & lpString
     ElseIf S >= 0 Then
-      Lines.Insert(S + 1, Line)
+      Lines.Insert(S + 1, lpKeyName & "=" & lpString)
     Else
       Lines.Add("[" & lpAppName & "]")
-      Lines.Add(Line)
+      Lines.Add(lpKeyName & "=" & lpString)
     End If
     IO.File.WriteAllLines(lpFileName, Lines)
     Return 1
