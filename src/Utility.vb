@@ -868,7 +868,7 @@ L0:
     ''' </summary>
     Shared Sub New()
       Dim Clsid As New Guid("0E59F1D5-1FBE-11D0-8FF2-00A0D10038BC")
-      FScriptControl = Activator.CreateInstance(Type.GetTypeFromCLSID(Clsid))
+      FScriptControl = CreateObject("MSScriptControl.ScriptControl")
       FScriptControl.Language = "VBScript"
     End Sub
     Sub New()
