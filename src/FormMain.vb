@@ -2474,6 +2474,12 @@ Public Class FormMain
 		FrameChoiceFactor.SetDefultFocus()
 	End Sub
 
+    ' GetDrivePatternType's index: speed input (6 data columns) prints straight (8), position input (8) rolling (10).
+    Public Enum TPatternType
+        ptStraight
+        ptRolling
+    End Enum
+
     Public Function GetDrivePatternType() As Integer
         ' -1 when no pattern is selected.
         Return FrameInputPattern.ComboBoxPattern.SelectedIndex

@@ -1011,7 +1011,7 @@ L0:
       report.Render("Image", deviceInfo,
                     AddressOf CreateStream, warnings)
 
-      ' Rendering leaves each stream at its end; rewinding lets Metafile read each page from the
+      ' Rendering leaves each stream at its end; rewinding lets PrintPage read each page from the
       ' start.
       For Each stream As IO.Stream In m_streams
         stream.Position = 0
@@ -1050,7 +1050,7 @@ L0:
     End Function
 
     Private Sub PrintPage(sender As Object, ev As System.Drawing.Printing.PrintPageEventArgs)
-      Dim pageImage As New System.Drawing.Imaging.Metafile(
+      Dim pageImage As System.Drawing.Image = System.Drawing.Image.FromStream(
             m_streams(m_currentPageIndex))
       ev.Graphics.DrawImage(pageImage, ev.PageBounds)
 
