@@ -111,7 +111,7 @@ Public Class _ReportSelectOptionForm
     End Sub
 End Class
 
-''' <summary>Summary: one row per element; odd elements go to DataTable1, even ones to DataTable2.</summary>
+''' <summary>Summary: one row per element; elements 1, 3, 5… go to DataTable1, 2, 4, 6… to DataTable2.</summary>
 Public Class TSummuryDataTable
     Inherits TReportDataTable
     Public ReadOnly Property RecNoColumn As DataColumn = Columns.Add("RecNo")
