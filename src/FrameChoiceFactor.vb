@@ -45,10 +45,6 @@ Public Class FrameChoiceFactor
     '左ボタン
     Private FLeftMouseDown As Boolean
 
-    <DllImport("uxtheme.dll", EntryPoint:="SetWindowTheme")> _
-    Private Shared Function SetWindowTheme(ByVal hwnd As System.IntPtr, ByVal subAppName As String, ByVal subIdList As String) As Integer
-    End Function
-    Public Declare Function SystemParametersInfo Lib "user32" Alias "SystemParametersInfoA" (ByVal uAction As Integer, ByVal uParam As Integer, ByVal lpFilename As Boolean, ByVal fuWinIni As Integer) As Integer
     Const SPI_SETKEYBOARDCUES = 4107
     Const SPIF_UPDATEINIFILE = 1
     Const SPIF_SENDWININICHANGE = 2
@@ -187,8 +183,9 @@ Public Class FrameChoiceFactor
             If .IsAttachable(Factor) Then
                 ' Each paste inserts a new clone, so CopiedFactor itself never enters the grid and
                 ' can be pasted again.
-                If .InsertFactor(Factor.Clone) Then
-                    Me.FPropertyGrid.SetFactor(Factor.Clone)
+                Factor = Factor.Clone
+                If .InsertFactor(Factor) Then
+                    Me.FPropertyGrid.SetFactor(Factor)
                 End If
             End If
         End With
@@ -888,7 +885,7 @@ Public Class FrameChoiceFactor
     Public Sub SetWindowTheme()
         ' Reading Handle creates the tab control's window if needed; the theme call applies to
         ' that window only.
-        SetWindowTheme(TabControlBlock.Handle, "", "")
+        UxTheme.SetWindowTheme(TabControlBlock.Handle, "", "")
     End Sub
 
     Public Sub SetDefaultTabFocus()

@@ -147,40 +147,11 @@ Public Class Utility
   End Class
 
   ''' <summary>
-  ''' Reads and writes go straight to the file through the Windows profile API; nothing is held in
+  ''' Reads and writes go straight to the file through the profile API; nothing is held in
   ''' memory, so there is nothing to flush.
   ''' </summary>
   Public Class TMemIniFile
     Private _FileName As String
-    <DllImport("KERNEL32.DLL")>
-    Private Shared Function WritePrivateProfileString(
-                                ByVal lpAppName As String,
-                                ByVal lpKeyName As String,
-                                ByVal lpString As String,
-                                ByVal lpFileName As String
-                                ) As Integer
-    End Function
-
-    <DllImport("KERNEL32.DLL", CharSet:=CharSet.Auto)>
-    Private Shared Function GetPrivateProfileString(
-                                ByVal lpAppName As String,
-                                ByVal lpKeyName As String,
-                                ByVal lpDefault As String,
-                                ByVal lpReturnedString As System.Text.StringBuilder,
-                                ByVal nSize As Integer,
-                                ByVal lpFileName As String
-                                ) As Integer
-    End Function
-
-    <DllImport("KERNEL32.DLL", CharSet:=CharSet.Auto)>
-    Private Shared Function GetPrivateProfileInt(
-                              ByVal lpAppName As String,
-                              ByVal lpKeyName As String,
-                              ByVal nDefault As Integer,
-                              ByVal lpFileName As String
-                              ) As Integer
-    End Function
-
     Public Sub New(FileName As String)
       _FileName = FileName
     End Sub
@@ -319,9 +290,6 @@ L0:
       End If
     End Function
 
-    Private Declare Function GetUserDefaultLCID Lib "KERNEL32" (
-    ) As Integer
-
     Shared Sub Load(IniFile As TMemIniFile)
       Dim Lang As Long
       Lang = IniFile.ReadInteger("UserLanguage", "UserLanguageType", -1)
@@ -374,16 +342,16 @@ L0:
 
     Shared Function ImageDir() As String
       Dim PictureDir As String = System.IO.Path.Combine(System.Windows.Forms.Application.StartupPath, "picture")
-      ' Paths end with a backslash so a file name can be appended directly; ultNone and any other
+      ' Paths end with a slash so a file name can be appended directly; ultNone and any other
       ' value use the English folder.
       If Get_Type() = TUserLanguageType.ultJapanese Then
-        ImageDir = System.IO.Path.Combine(PictureDir, "ja\")
+        ImageDir = System.IO.Path.Combine(PictureDir, "ja/")
       ElseIf Get_Type() = TUserLanguageType.ultEnglish Then
-        ImageDir = System.IO.Path.Combine(PictureDir, "en\")
+        ImageDir = System.IO.Path.Combine(PictureDir, "en/")
       ElseIf Get_Type() = TUserLanguageType.ultChinese Then
-        ImageDir = System.IO.Path.Combine(PictureDir, "cn\")
+        ImageDir = System.IO.Path.Combine(PictureDir, "cn/")
       Else
-        ImageDir = System.IO.Path.Combine(PictureDir, "en\")
+        ImageDir = System.IO.Path.Combine(PictureDir, "en/")
       End If
     End Function
 
@@ -872,7 +840,7 @@ L0:
     ''' </summary>
     Shared Sub New()
       Dim Clsid As New Guid("0E59F1D5-1FBE-11D0-8FF2-00A0D10038BC")
-      FScriptControl = Activator.CreateInstance(Type.GetTypeFromCLSID(Clsid))
+      FScriptControl = CreateObject("MSScriptControl.ScriptControl")
       FScriptControl.Language = "VBScript"
     End Sub
     Sub New()
@@ -1015,7 +983,7 @@ L0:
       report.Render("Image", deviceInfo,
                     AddressOf CreateStream, warnings)
 
-      ' Rendering leaves each stream at its end; rewinding lets Metafile read each page from the
+      ' Rendering leaves each stream at its end; rewinding lets PrintPage read each page from the
       ' start.
       For Each stream As IO.Stream In m_streams
         stream.Position = 0
@@ -1054,7 +1022,7 @@ L0:
     End Function
 
     Private Sub PrintPage(sender As Object, ev As System.Drawing.Printing.PrintPageEventArgs)
-      Dim pageImage As New System.Drawing.Imaging.Metafile(
+      Dim pageImage As System.Drawing.Image = System.Drawing.Image.FromStream(
             m_streams(m_currentPageIndex))
       ev.Graphics.DrawImage(pageImage, ev.PageBounds)
 
