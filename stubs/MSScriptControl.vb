@@ -6,7 +6,7 @@
 ' ":" and line continuation " _"; operators ^ - (sign) * / \ Mod + - & = <> < > <= >= Not And Or
 ' Xor; literals: numbers (1, 1.5, .5, 1E-05), "strings" ("" escapes a quote), True, False, Empty;
 ' one-argument functions Abs Sqr Int Fix Round Sgn Exp Log Sin Cos Tan Atn CDbl CInt CLng CSng
-' CStr CBool Len UCase LCase Trim IsEmpty IsNumeric. Names are case-insensitive; a name never
+' CStr CBool Len UCase LCase Trim IsEmpty IsNumeric UBound. Names are case-insensitive; a name never
 ' assigned is Empty (Eval gives Nothing). Errors throw an Exception naming the line.
 Namespace Global.MSScriptControl
   <System.Runtime.InteropServices.ProgId("MSScriptControl.ScriptControl")>
@@ -303,6 +303,7 @@ Namespace Global.MSScriptControl
         Case "lcase" : Return Str(X).ToLowerInvariant()
         Case "trim" : Return Str(X).Trim(" "c)
         Case "isempty" : Return X Is Nothing
+        Case "ubound" : Return CType(X, Object()).Length - 1
         Case "isnumeric" : Return Not TypeOf X Is Object() AndAlso (Not TypeOf X Is String OrElse IsNum(X))
       End Select
       Throw New Exception("Unknown function or array '" & N & "'")

@@ -3,15 +3,15 @@
 -- inputs and formulas, the drive-pattern grid scripts, the interval-torque formulas and the acceleration curves.
 --
 -- Calculation units, shared by every formula that meets these values (the judgement formulas included):
---   time s; motor speed ("Frequency") r/min; inertia kg*m^2; torque N*m; force N; mass kg; length mm.
+--   time s; motor speed ("Frequency") r/min; inertia kg*cm^2; torque N*m; force N; mass kg; length mm.
 -- Carry values an element hands towards the motor, each referred to the element's input side:
 --   rotating input: JL load inertia, TF friction torque, TU extra starting torque, TH holding (gravity,
---                   external) torque, B backlash [deg], V load travel per revolution;
---   straight input: WA moving mass, F friction force, U extra starting force, H holding force, A backlash [mm],
---                   V load travel per mm.
+--                   external) torque, V load travel per revolution, B backlash as load travel;
+--   straight input: WA moving mass, F friction force, U extra starting force, H holding force, V load travel
+--                   per mm, A backlash as load travel.
 --   The load end starts with V = 1, so at the motor V is the load travel per motor revolution: mm/rev when the
---   last element moves straight, rev/rev when it turns. Load speed in the drive-pattern grids = Frequency * V
---   (mm/min or r/min), positions are mm or deg.
+--   last element moves straight, rev/rev when it turns; B is in the same load units (mm or rev). Load speed in
+--   the drive-pattern grids = Frequency * V (mm/min or r/min), positions are mm or deg.
 
 -- configuration (every cfg_value numeric; text settings in cfg_name)
 INSERT INTO s_config (cfg_cd, cfg_class, cfg_name, cfg_value) VALUES
@@ -375,15 +375,15 @@ INSERT INTO t_machine_element (tme_cd, tme_mmb_cd, tme_name, tme_behavior, tme_e
 -- input items (tmv_start_value in the calculation unit tmv_muv_cd; tmv_req_value 1 = zero not allowed) and the
 -- unit of each carry value for printouts (tmv_cd 900-909, in no element)
 INSERT INTO t_machine_value (tmv_cd, tmv_name, tmv_symbol, tmv_start_value, tmv_max_value, tmv_muv_cd, tmv_req_value) VALUES
- (1, 'Gear inertia', 'Jg', 0, NULL, 60, NULL),
+ (1, 'Gear inertia', 'Jg', 0, NULL, 61, NULL),
  (79, 'Gear friction torque', 'Tg', 0, NULL, 70, NULL),
  (94, 'Reduction ratio', 'N', 1, NULL, 120, NULL),
  (96, 'Gear efficiency', 'Eta', 1, NULL, 140, NULL),
  (110, 'Gear backlash', 'B', 0, NULL, 40, NULL),
- (200, 'Coupling inertia', 'Jc', 0.00001, NULL, 60, 1),
+ (200, 'Coupling inertia', 'Jc', 0.1, NULL, 61, 1),
  (201, 'Reduction ratio', 'Ratio', 10, NULL, 120, 1),
  (202, 'Efficiency', 'Eff', 0.9, NULL, 140, 1),
- (203, 'Inertia at the input', 'Jgr', 0.00002, NULL, 60, NULL),
+ (203, 'Inertia at the input', 'Jgr', 0.2, NULL, 61, NULL),
  (204, 'Backlash at the output', 'Bl', 0.05, NULL, 40, NULL),
  (205, 'Driving pulley diameter', 'D1', 40, NULL, 30, 1),
  (206, 'Driven pulley diameter', 'D2', 80, NULL, 30, 1),
@@ -407,11 +407,10 @@ INSERT INTO t_machine_value (tmv_cd, tmv_name, tmv_symbol, tmv_start_value, tmv_
  (224, 'Work mass', 'Mw', 2, NULL, 50, NULL),
  (225, 'Work radius', 'Rw', 80, NULL, 30, NULL),
  (226, 'Torque', 'Te', 1, NULL, 70, 1),
- (900, 'Load inertia', 'JLout', NULL, NULL, 60, NULL),
+ (900, 'Load inertia', 'JLout', NULL, NULL, 61, NULL),
  (901, 'Friction torque', 'TFout', NULL, NULL, 70, NULL),
  (902, 'Starting torque', 'TUout', NULL, NULL, 70, NULL),
  (903, 'Holding torque', 'THout', NULL, NULL, 70, NULL),
- (904, 'Backlash', 'Bout', NULL, NULL, 40, NULL),
  (905, 'Moving mass', 'WAout', NULL, NULL, 50, NULL),
  (906, 'Friction force', 'Fout', NULL, NULL, 80, NULL),
  (907, 'Starting force', 'Uout', NULL, NULL, 80, NULL),
@@ -441,7 +440,7 @@ INSERT INTO m_machine_calc_value (mcv_cd, mcv_tme_cd, mcv_value) VALUES
  (1004, 10, 'TUout = TUin / (N * Eta)'),
  (1005, 10, 'THout = THin / (N * Eta)'),
  (1006, 10, 'Vout = Vin / N'),
- (1007, 10, 'Bout = (Bin + B) * N'),
+ (1007, 10, 'Bout = Bin + B / 360 * Vin'),
  (1100, 11, 'JLout = JLin + Jc'),
  (1101, 11, 'TFout = TFin'),
  (1102, 11, 'TUout = TUin'),
@@ -453,37 +452,37 @@ INSERT INTO m_machine_calc_value (mcv_cd, mcv_tme_cd, mcv_value) VALUES
  (1202, 12, 'TUout = TUin / (Ratio * Eff)'),
  (1203, 12, 'THout = THin / (Ratio * Eff)'),
  (1204, 12, 'Vout = Vin / Ratio'),
- (1205, 12, 'Bout = (Bin + Bl) * Ratio'),
+ (1205, 12, 'Bout = Bin + Bl / 360 * Vin'),
  (1300, 13, 'R = D2 / D1'),
- (1301, 13, 'J1 = pi * Rho * (Wp / 1000) * (D1 / 1000) ^ 4 / 32'),
- (1302, 13, 'J2 = pi * Rho * (Wp / 1000) * (D2 / 1000) ^ 4 / 32'),
- (1303, 13, 'JLout = J1 + Mb * (D1 / 2000) ^ 2 + (J2 + JLin) / R ^ 2'),
+ (1301, 13, 'J1 = pi * Rho * (Wp / 1000) * (D1 / 1000) ^ 4 / 32 * 10000'),
+ (1302, 13, 'J2 = pi * Rho * (Wp / 1000) * (D2 / 1000) ^ 4 / 32 * 10000'),
+ (1303, 13, 'JLout = J1 + Mb * (D1 / 20) ^ 2 + (J2 + JLin) / R ^ 2'),
  (1304, 13, 'TFout = TFin / (R * Eff)'),
  (1305, 13, 'TUout = TUin / (R * Eff)'),
  (1306, 13, 'THout = THin / (R * Eff)'),
  (1307, 13, 'Vout = Vin / R'),
- (1308, 13, 'Bout = Bin * R'),
- (2100, 21, 'K = P / 1000 / (2 * pi)'),
- (2101, 21, 'JLout = pi * Rho * (Ls / 1000) * (Ds / 1000) ^ 4 / 32 + WAin * K ^ 2'),
- (2102, 21, 'TFout = Fin * K / Eff'),
- (2103, 21, 'TUout = Uin * K / Eff'),
- (2104, 21, 'THout = Hin * K / Eff'),
+ (1308, 13, 'Bout = Bin'),
+ (2100, 21, 'K = P / 10 / (2 * pi)'),
+ (2101, 21, 'JLout = pi * Rho * (Ls / 1000) * (Ds / 1000) ^ 4 / 32 * 10000 + WAin * K ^ 2'),
+ (2102, 21, 'TFout = Fin * K / 100 / Eff'),
+ (2103, 21, 'TUout = Uin * K / 100 / Eff'),
+ (2104, 21, 'THout = Hin * K / 100 / Eff'),
  (2105, 21, 'Vout = Vin * P'),
- (2106, 21, 'Bout = Ain / P * 360'),
- (2200, 22, 'K = Dp / 2000'),
- (2201, 22, 'JLout = pi * Rho * (Wp / 1000) * (Dp / 1000) ^ 4 / 32 + WAin * K ^ 2'),
- (2202, 22, 'TFout = Fin * K / Eff'),
- (2203, 22, 'TUout = Uin * K / Eff'),
- (2204, 22, 'THout = Hin * K / Eff'),
+ (2106, 21, 'Bout = Ain'),
+ (2200, 22, 'K = Dp / 20'),
+ (2201, 22, 'JLout = pi * Rho * (Wp / 1000) * (Dp / 1000) ^ 4 / 32 * 10000 + WAin * K ^ 2'),
+ (2202, 22, 'TFout = Fin * K / 100 / Eff'),
+ (2203, 22, 'TUout = Uin * K / 100 / Eff'),
+ (2204, 22, 'THout = Hin * K / 100 / Eff'),
  (2205, 22, 'Vout = Vin * pi * Dp'),
- (2206, 22, 'Bout = Ain / (pi * Dp) * 360'),
- (2300, 23, 'K = Dp / 2000'),
- (2301, 23, 'JLout = 2 * pi * Rho * (Wp / 1000) * (Dp / 1000) ^ 4 / 32 + (WAin + Mb) * K ^ 2'),
- (2302, 23, 'TFout = Fin * K / Eff'),
- (2303, 23, 'TUout = Uin * K / Eff'),
- (2304, 23, 'THout = Hin * K / Eff'),
+ (2206, 22, 'Bout = Ain'),
+ (2300, 23, 'K = Dp / 20'),
+ (2301, 23, 'JLout = 2 * pi * Rho * (Wp / 1000) * (Dp / 1000) ^ 4 / 32 * 10000 + (WAin + Mb) * K ^ 2'),
+ (2302, 23, 'TFout = Fin * K / 100 / Eff'),
+ (2303, 23, 'TUout = Uin * K / 100 / Eff'),
+ (2304, 23, 'THout = Hin * K / 100 / Eff'),
  (2305, 23, 'Vout = Vin * pi * Dp'),
- (2306, 23, 'Bout = Ain / (pi * Dp) * 360'),
+ (2306, 23, 'Bout = Ain'),
  (3100, 31, 'S = Mu0 - Mu'),
  (3101, 31, 'If S < 0 Then S = 0'),
  (3102, 31, 'WAout = WAin + M'),
@@ -504,13 +503,13 @@ INSERT INTO m_machine_calc_value (mcv_cd, mcv_tme_cd, mcv_value) VALUES
  (3303, 33, 'Hout = Hin + Fe'),
  (3304, 33, 'Aout = Ain'),
  (3305, 33, 'Vout = Vin'),
- (4100, 41, 'JLout = JLin + pi * Rho * (Tk / 1000) * (D / 1000) ^ 4 / 32'),
+ (4100, 41, 'JLout = JLin + pi * Rho * (Tk / 1000) * (D / 1000) ^ 4 / 32 * 10000'),
  (4101, 41, 'TFout = TFin + Tf'),
  (4102, 41, 'TUout = TUin'),
  (4103, 41, 'THout = THin'),
  (4104, 41, 'Vout = Vin'),
  (4105, 41, 'Bout = Bin'),
- (4200, 42, 'JLout = JLin + pi * Rho * (Tk / 1000) * (D / 1000) ^ 4 / 32 + Mw * (Rw / 1000) ^ 2'),
+ (4200, 42, 'JLout = JLin + pi * Rho * (Tk / 1000) * (D / 1000) ^ 4 / 32 * 10000 + Mw * (Rw / 10) ^ 2'),
  (4201, 42, 'TFout = TFin + Tf'),
  (4202, 42, 'TUout = TUin'),
  (4203, 42, 'THout = THin'),
@@ -526,14 +525,14 @@ INSERT INTO m_machine_calc_value (mcv_cd, mcv_tme_cd, mcv_value) VALUES
 -- values worked out from an element's inputs for display (the script sees only the inputs and sets Result)
 INSERT INTO m_tmp_calc (mtc_cd, mtc_tme_cd, mtc_title, mtc_value, mtc_muv_cd) VALUES
  (2, 13, 'Speed ratio', 'Result = D2 / D1', 120),
- (3, 21, 'Screw inertia', 'Result = 3.14159265358979 * Rho * (Ls / 1000) * (Ds / 1000) ^ 4 / 32', 60),
+ (3, 21, 'Screw inertia', 'Result = 3.14159265358979 * Rho * (Ls / 1000) * (Ds / 1000) ^ 4 / 32 * 10000', 61),
  (4, 21, 'Travel per revolution', 'Result = P', 30),
  (5, 22, 'Travel per revolution', 'Result = 3.14159265358979 * Dp', 30),
  (6, 23, 'Travel per revolution', 'Result = 3.14159265358979 * Dp', 30),
  (7, 31, 'Friction force', 'Result = Mu * M * 9.80665', 80),
  (8, 32, 'Holding force', 'Result = (M - Mc) * 9.80665', 80),
- (9, 41, 'Disc inertia', 'Result = 3.14159265358979 * Rho * (Tk / 1000) * (D / 1000) ^ 4 / 32', 60),
- (10, 42, 'Table and work inertia', 'Result = 3.14159265358979 * Rho * (Tk / 1000) * (D / 1000) ^ 4 / 32 + Mw * (Rw / 1000) ^ 2', 60);
+ (9, 41, 'Disc inertia', 'Result = 3.14159265358979 * Rho * (Tk / 1000) * (D / 1000) ^ 4 / 32 * 10000', 61),
+ (10, 42, 'Table and work inertia', 'Result = 3.14159265358979 * Rho * (Tk / 1000) * (D / 1000) ^ 4 / 32 * 10000 + Mw * (Rw / 10) ^ 2', 61);
 
 -- drive-pattern grid scripts and interval-torque formulas (lines joined with CRLF below)
 INSERT INTO m_drive_pattern (mdp_cd, mdp_class, mdp_value) VALUES
@@ -573,7 +572,7 @@ FStop = Direction
 FSpeed = Frequency * V
 Alpha = 0
 If TimeInterval > 0 Then Alpha = (Frequency - PreFrequency) * 2 * pi / 60 / TimeInterval
-FAdjustableSpeedTorque = (JL + RotorInertia) * Alpha
+FAdjustableSpeedTorque = (JL + RotorInertia) / 10000 * Alpha
 FAdjustableSpeedTorqueS = FAdjustableSpeedTorque * Modulus
 FFrictionTorque = TF * Direction
 FStartingTorque = 0

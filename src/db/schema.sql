@@ -1,5 +1,6 @@
 -- Schema of the program's database (the three Renbebex3_1*.mdb files are SQLite files built from this
--- and data-*.sql). Flags are 0/1, ids INTEGER; text keys compare without regard to case, as in Jet.
+-- and data-*.sql). Flags are 0/1, ids INTEGER, real numbers DOUBLE (Mono.Data.Sqlite reads REAL as Single); text keys
+-- compare without regard to case, as in Jet.
 -- system
 CREATE TABLE s_config (cfg_cd INTEGER PRIMARY KEY, cfg_class TEXT NOT NULL COLLATE NOCASE, cfg_name TEXT, cfg_value INTEGER NOT NULL DEFAULT 0 CHECK (typeof(cfg_value) = 'integer'));
 CREATE TABLE s_message (msg_cd INTEGER PRIMARY KEY, msg_class TEXT NOT NULL COLLATE NOCASE, msg_control TEXT COLLATE NOCASE, msg_value TEXT, msg_symbol TEXT);
@@ -12,16 +13,16 @@ CREATE TABLE m_db_version (mdv_cd INTEGER PRIMARY KEY, mdv_value TEXT NOT NULL);
 CREATE TABLE m_motor_function (mmf_cd INTEGER PRIMARY KEY, mmf_name TEXT NOT NULL, mmf_feature TEXT NOT NULL, mmf_value TEXT NOT NULL, mmf_hide INTEGER NOT NULL DEFAULT 0, mmf_order INTEGER);
 CREATE TABLE t_motor_series (tms_cd INTEGER PRIMARY KEY, tms_mmf_cd INTEGER NOT NULL REFERENCES m_motor_function(mmf_cd), tms_name TEXT NOT NULL, tms_feature TEXT NOT NULL, tms_image TEXT NOT NULL, tms_option_image TEXT NOT NULL, tms_interface TEXT NOT NULL, tms_hide INTEGER NOT NULL DEFAULT 0, tms_orderby INTEGER);
 CREATE TABLE m_option_connect_image (moc_cd INTEGER PRIMARY KEY, moc_value TEXT NOT NULL);
-CREATE TABLE m_search_output (mso_cd INTEGER PRIMARY KEY, mso_name TEXT NOT NULL, mso_n_output REAL, mso_orderby INTEGER);
+CREATE TABLE m_search_output (mso_cd INTEGER PRIMARY KEY, mso_name TEXT NOT NULL, mso_n_output DOUBLE, mso_orderby INTEGER);
 CREATE TABLE m_search_phase (msp_cd INTEGER PRIMARY KEY, msp_name TEXT NOT NULL, msp_orderby INTEGER);
-CREATE TABLE m_search_supply (mss_cd INTEGER PRIMARY KEY, mss_name TEXT NOT NULL, mss_n_supply REAL NOT NULL, mss_orderby INTEGER);
-CREATE TABLE m_search_encoder (mse_cd INTEGER PRIMARY KEY, mse_name TEXT NOT NULL, mse_range REAL NOT NULL, mse_m_res INTEGER NOT NULL, mse_orderby INTEGER);
+CREATE TABLE m_search_supply (mss_cd INTEGER PRIMARY KEY, mss_name TEXT NOT NULL, mss_n_supply DOUBLE NOT NULL, mss_orderby INTEGER);
+CREATE TABLE m_search_encoder (mse_cd INTEGER PRIMARY KEY, mse_name TEXT NOT NULL, mse_range DOUBLE NOT NULL, mse_m_res INTEGER NOT NULL, mse_orderby INTEGER);
 CREATE TABLE m_search_brake (msb_cd INTEGER PRIMARY KEY, msb_name TEXT NOT NULL, msb_n_brake TEXT, msb_value TEXT NOT NULL, msb_orderby INTEGER);
 CREATE TABLE m_search_motor_gear (msmg_cd INTEGER PRIMARY KEY, msmg_name TEXT NOT NULL, msmg_value TEXT NOT NULL, msmg_orderby INTEGER);
 CREATE TABLE m_search_oil_seal (msos_cd INTEGER PRIMARY KEY, msos_name TEXT NOT NULL, msos_orderby INTEGER);
 CREATE TABLE m_search_motor_shaft (msms_cd INTEGER PRIMARY KEY, msms_name TEXT NOT NULL, msms_orderby INTEGER);
 CREATE TABLE m_search_gear_type (msgt_cd INTEGER PRIMARY KEY, msgt_name TEXT NOT NULL, msgt_orderby INTEGER);
-CREATE TABLE m_search_gear_rate (msgr_cd INTEGER PRIMARY KEY, msgr_name TEXT NOT NULL, msgr_value REAL NOT NULL, msgr_hide INTEGER NOT NULL DEFAULT 0, msgr_orderby INTEGER);
+CREATE TABLE m_search_gear_rate (msgr_cd INTEGER PRIMARY KEY, msgr_name TEXT NOT NULL, msgr_value DOUBLE NOT NULL, msgr_hide INTEGER NOT NULL DEFAULT 0, msgr_orderby INTEGER);
 CREATE TABLE m_search_gear_shaft (msgs_cd INTEGER PRIMARY KEY, msgs_name TEXT NOT NULL, msgs_orderby INTEGER);
 CREATE TABLE m_search_with_cable (mswc_cd INTEGER PRIMARY KEY, mswc_name TEXT NOT NULL, mswc_orderby INTEGER);
 CREATE TABLE m_amplifier_price (map_cd INTEGER PRIMARY KEY, map_model TEXT NOT NULL COLLATE NOCASE, map_model2 TEXT COLLATE NOCASE, map_price INTEGER NOT NULL, map_price2 INTEGER);
@@ -32,12 +33,12 @@ CREATE TABLE t_motor_value (msv_cd INTEGER PRIMARY KEY, msv_tms_cd INTEGER NOT N
   msv_msmg_cd INTEGER NOT NULL REFERENCES m_search_motor_gear(msmg_cd), msv_msgr_cd INTEGER REFERENCES m_search_gear_rate(msgr_cd),
   msv_msgt_cd INTEGER REFERENCES m_search_gear_type(msgt_cd), msv_map_cd INTEGER NOT NULL REFERENCES m_amplifier_price(map_cd),
   msv_amplifier TEXT NOT NULL, msv_amplifier1 TEXT NOT NULL DEFAULT '-', msv_amplifier2 TEXT NOT NULL DEFAULT '-', msv_backlash TEXT NOT NULL,
-  msv_s_rotorinertia REAL NOT NULL, msv_m_warninginertia REAL, msv_s_maxtorque REAL NOT NULL, msv_s_ratedtorque REAL NOT NULL, msv_s_stall_torque REAL,
-  msv_s_maxspeed REAL NOT NULL, msv_s_minspeed REAL NOT NULL, msv_s_ratedspeed REAL NOT NULL, msv_m_tripsupply REAL NOT NULL, msv_m_capacitor REAL NOT NULL,
-  msv_s_phaseresistance REAL NOT NULL, msv_s_ratedcurrent REAL NOT NULL, msv_m_allowabledischarge REAL NOT NULL, msv_m_momentarydischarge REAL NOT NULL,
-  msv_m_warningallowabledischarge REAL NOT NULL, msv_m_warningmomentarydischarge REAL NOT NULL, msv_m_warningtorquedef REAL NOT NULL,
-  msv_m_warningtorquehigh REAL NOT NULL, msv_m_warningtorquelow REAL NOT NULL, msv_gearinertia REAL NOT NULL, msv_geartorque REAL NOT NULL,
-  msv_m_geareta REAL NOT NULL, msv_m_externalresistor REAL NOT NULL, msv_m_externalresistorcapacity REAL NOT NULL, msv_s_backlash REAL NOT NULL,
+  msv_s_rotorinertia DOUBLE NOT NULL, msv_m_warninginertia DOUBLE, msv_s_maxtorque DOUBLE NOT NULL, msv_s_ratedtorque DOUBLE NOT NULL, msv_s_stall_torque DOUBLE,
+  msv_s_maxspeed DOUBLE NOT NULL, msv_s_minspeed DOUBLE NOT NULL, msv_s_ratedspeed DOUBLE NOT NULL, msv_m_tripsupply DOUBLE NOT NULL, msv_m_capacitor DOUBLE NOT NULL,
+  msv_s_phaseresistance DOUBLE NOT NULL, msv_s_ratedcurrent DOUBLE NOT NULL, msv_m_allowabledischarge DOUBLE NOT NULL, msv_m_momentarydischarge DOUBLE NOT NULL,
+  msv_m_warningallowabledischarge DOUBLE NOT NULL, msv_m_warningmomentarydischarge DOUBLE NOT NULL, msv_m_warningtorquedef DOUBLE NOT NULL,
+  msv_m_warningtorquehigh DOUBLE NOT NULL, msv_m_warningtorquelow DOUBLE NOT NULL, msv_gearinertia DOUBLE NOT NULL, msv_geartorque DOUBLE NOT NULL,
+  msv_m_geareta DOUBLE NOT NULL, msv_m_externalresistor DOUBLE NOT NULL, msv_m_externalresistorcapacity DOUBLE NOT NULL, msv_s_backlash DOUBLE NOT NULL,
   msv_pureexternalresistor TEXT NOT NULL, msv_mswc INTEGER NOT NULL DEFAULT 0);
 CREATE TABLE m_ext_code (mxc_cd INTEGER PRIMARY KEY, mxc_tms_cd INTEGER NOT NULL REFERENCES t_motor_series(tms_cd),
   mxc_msb_cd INTEGER NOT NULL REFERENCES m_search_brake(msb_cd), mxc_msmg_cd INTEGER NOT NULL REFERENCES m_search_motor_gear(msmg_cd),
@@ -46,7 +47,7 @@ CREATE TABLE m_ext_code (mxc_cd INTEGER PRIMARY KEY, mxc_tms_cd INTEGER NOT NULL
   mxc_msgs_cd INTEGER REFERENCES m_search_gear_shaft(msgs_cd));
 CREATE TABLE m_motor_price (mmp_cd INTEGER PRIMARY KEY, mmp_msv_cd INTEGER NOT NULL REFERENCES t_motor_value(msv_cd), mmp_mxc_cd INTEGER NOT NULL REFERENCES m_ext_code(mxc_cd), mmp_model TEXT NOT NULL COLLATE NOCASE, mmp_price INTEGER NOT NULL);
 CREATE TABLE m_brushless (mbl_cd INTEGER PRIMARY KEY, mbl_motor_cd INTEGER NOT NULL REFERENCES t_motor_value(msv_cd), mbl_mso_cd INTEGER REFERENCES m_search_output(mso_cd),
-  mbl_msmg_model TEXT COLLATE NOCASE, mbl_msmg_price INTEGER, mbl_msgr_cd TEXT, t1 REAL, t2 REAL, t4 REAL, t5 REAL, t8 REAL, t9 REAL, j1 REAL, j3 REAL, time1 REAL, n1 REAL, n2 REAL, n4 REAL, n5 REAL, n7 REAL);
+  mbl_msmg_model TEXT COLLATE NOCASE, mbl_msmg_price INTEGER, mbl_msgr_cd TEXT, t1 DOUBLE, t2 DOUBLE, t4 DOUBLE, t5 DOUBLE, t8 DOUBLE, t9 DOUBLE, j1 DOUBLE, j3 DOUBLE, time1 DOUBLE, n1 DOUBLE, n2 DOUBLE, n4 DOUBLE, n5 DOUBLE, n7 DOUBLE);
 CREATE TABLE t_ext_output_not (txon_cd INTEGER PRIMARY KEY, txon_mxc_cd INTEGER NOT NULL REFERENCES m_ext_code(mxc_cd), txon_mso_cd INTEGER NOT NULL REFERENCES m_search_output(mso_cd));
 CREATE TABLE t_temporary_calc_value (msv_cd INTEGER, mxc_cd INTEGER, msv_model_all TEXT);
 -- options
@@ -86,14 +87,14 @@ CREATE TABLE t_machine_element (tme_cd INTEGER PRIMARY KEY, tme_mmb_cd INTEGER N
 CREATE TABLE m_machine_calc_value (mcv_cd INTEGER PRIMARY KEY, mcv_tme_cd INTEGER NOT NULL REFERENCES t_machine_element(tme_cd), mcv_value TEXT);
 CREATE TABLE m_machine_unit_class (muc_cd INTEGER PRIMARY KEY, muc_name TEXT NOT NULL, muc_default_muv_cd INTEGER NOT NULL, muc_mmc_cd INTEGER);
 CREATE TABLE t_machine_unit_value (muv_cd INTEGER PRIMARY KEY, muv_muc_cd INTEGER NOT NULL REFERENCES m_machine_unit_class(muc_cd), muv_symbol TEXT NOT NULL);
-CREATE TABLE m_machine_unit_exc (mue_cd INTEGER PRIMARY KEY, mue_from_muv_cd INTEGER NOT NULL, mue_to_muv_cd INTEGER NOT NULL, mue_exchange REAL NOT NULL, UNIQUE (mue_from_muv_cd, mue_to_muv_cd));
-CREATE TABLE t_machine_value (tmv_cd INTEGER PRIMARY KEY, tmv_name TEXT NOT NULL, tmv_symbol TEXT NOT NULL, tmv_start_value REAL, tmv_max_value REAL, tmv_muv_cd INTEGER, tmv_req_value INTEGER);
+CREATE TABLE m_machine_unit_exc (mue_cd INTEGER PRIMARY KEY, mue_from_muv_cd INTEGER NOT NULL, mue_to_muv_cd INTEGER NOT NULL, mue_exchange DOUBLE NOT NULL, UNIQUE (mue_from_muv_cd, mue_to_muv_cd));
+CREATE TABLE t_machine_value (tmv_cd INTEGER PRIMARY KEY, tmv_name TEXT NOT NULL, tmv_symbol TEXT NOT NULL, tmv_start_value DOUBLE, tmv_max_value DOUBLE, tmv_muv_cd INTEGER, tmv_req_value INTEGER);
 CREATE TABLE t_machine_value_cross (mvc_cd INTEGER PRIMARY KEY, mvc_tme_cd INTEGER NOT NULL, mvc_tmv_cd INTEGER NOT NULL);
 CREATE TABLE m_tmp_calc (mtc_cd INTEGER PRIMARY KEY, mtc_tme_cd INTEGER NOT NULL, mtc_title TEXT, mtc_value TEXT, mtc_muv_cd INTEGER);
 CREATE TABLE m_machine_material_class (mmc_cd INTEGER PRIMARY KEY, mmc_name TEXT);
-CREATE TABLE m_machine_material (mmm_cd INTEGER PRIMARY KEY, mmm_mmc_cd INTEGER NOT NULL, mmm_name TEXT NOT NULL, mmm_value REAL NOT NULL, mmm_muv_cd INTEGER NOT NULL);
+CREATE TABLE m_machine_material (mmm_cd INTEGER PRIMARY KEY, mmm_mmc_cd INTEGER NOT NULL, mmm_name TEXT NOT NULL, mmm_value DOUBLE NOT NULL, mmm_muv_cd INTEGER NOT NULL);
 CREATE TABLE m_drive_pattern (mdp_cd INTEGER PRIMARY KEY, mdp_class TEXT NOT NULL UNIQUE COLLATE NOCASE, mdp_value TEXT NOT NULL);
-CREATE TABLE m_sigmoidal_curve (msc_cd INTEGER PRIMARY KEY, msc_drive_caption TEXT NOT NULL, msc_modulus REAL NOT NULL, msc_motor_caption TEXT NOT NULL, msc_editable INTEGER NOT NULL, msc_adhibition INTEGER NOT NULL);
+CREATE TABLE m_sigmoidal_curve (msc_cd INTEGER PRIMARY KEY, msc_drive_caption TEXT NOT NULL, msc_modulus DOUBLE NOT NULL, msc_motor_caption TEXT NOT NULL, msc_editable INTEGER NOT NULL, msc_adhibition INTEGER NOT NULL);
 -- PARTcommunity / CAD
 CREATE TABLE t_partcommunity_url (url_cd INTEGER PRIMARY KEY, lina TEXT NOT NULL COLLATE NOCASE, path1 TEXT, mmf_cd INTEGER, url TEXT NOT NULL);
 CREATE TABLE t_part_data_manager_data_category (id INTEGER PRIMARY KEY, category TEXT, caption TEXT);
