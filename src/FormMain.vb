@@ -1153,7 +1153,7 @@ Public Class FormMain
 
         Dim VersionList As New List(Of String)
 
-        Dim VersionInfo As FileVersionInfo = Process.GetCurrentProcess().MainModule.FileVersionInfo
+        Dim VersionInfo As FileVersionInfo = FileVersionInfo.GetVersionInfo(Application.ExecutablePath)
         VersionList.Add(VersionInfo.ProductName)
         VersionList.Add(Version)
         VersionList.Add(FMDBVersion)
@@ -2473,6 +2473,12 @@ Public Class FormMain
 		FrameChoiceFactor.GetBlockPanel().Grid.CurrentCell = FrameChoiceFactor.GetBlockPanel().Grid(0, 0)
 		FrameChoiceFactor.SetDefultFocus()
 	End Sub
+
+    ' GetDrivePatternType's index: speed input (6 data columns) prints straight (8), position input (8) rolling (10).
+    Public Enum TPatternType
+        ptStraight
+        ptRolling
+    End Enum
 
     Public Function GetDrivePatternType() As Integer
         ' -1 when no pattern is selected.

@@ -4,10 +4,10 @@ Imports System.Runtime.InteropServices
 
 Imports Block
 Imports CalcDischarge
-Imports ChoiceFactorGrid
+Imports Elvira.ChoiceFactorGrid
 Imports Measure
 Imports UnitErrorMessage
-Imports UnitFormDebug
+Imports Elvira.UnitFormDebug
 
 Public Class FrameChoiceFactor
     ''' <summary>
@@ -45,10 +45,6 @@ Public Class FrameChoiceFactor
     '左ボタン
     Private FLeftMouseDown As Boolean
 
-    <DllImport("uxtheme.dll", EntryPoint:="SetWindowTheme")> _
-    Private Shared Function SetWindowTheme(ByVal hwnd As System.IntPtr, ByVal subAppName As String, ByVal subIdList As String) As Integer
-    End Function
-    Public Declare Function SystemParametersInfo Lib "user32" Alias "SystemParametersInfoA" (ByVal uAction As Integer, ByVal uParam As Integer, ByVal lpFilename As Boolean, ByVal fuWinIni As Integer) As Integer
     Const SPI_SETKEYBOARDCUES = 4107
     Const SPIF_UPDATEINIFILE = 1
     Const SPIF_SENDWININICHANGE = 2
@@ -187,8 +183,9 @@ Public Class FrameChoiceFactor
             If .IsAttachable(Factor) Then
                 ' Each paste inserts a new clone, so CopiedFactor itself never enters the grid and
                 ' can be pasted again.
-                If .InsertFactor(Factor.Clone) Then
-                    Me.FPropertyGrid.SetFactor(Factor.Clone)
+                Factor = Factor.Clone
+                If .InsertFactor(Factor) Then
+                    Me.FPropertyGrid.SetFactor(Factor)
                 End If
             End If
         End With
@@ -283,6 +280,28 @@ Public Class FrameChoiceFactor
 
         Me.InitializeDragFactors()
     End Sub
+
+    Private Sub BlockGridOnMouseDown(ByVal sender As Object, ByVal e As MouseEventArgs)
+        Me.FLeftMouseDown = (e.Button = Windows.Forms.MouseButtons.Left)
+        If Me.FLeftMouseDown Then Me.mouseDownPoint = e.Location
+    End Sub
+
+    Private Sub ChoicedGridOnMouseDown(ByVal sender As Object, ByVal e As MouseEventArgs)
+        If Not ChoicedDisableGridOnMouseDown(sender, e) OrElse e.Button <> Windows.Forms.MouseButtons.Left Then Exit Sub
+        Dim Grid As TChoicedFactorGrid = CType(sender, TChoicedFactorGrid)
+        Me.FIsDraggingColumnIndex = Grid.CurrentCell.ColumnIndex
+        Me.FIsDraggingRowIndex = Grid.CurrentCell.RowIndex
+        Me.mouseDownPoint = e.Location
+    End Sub
+
+    Private Function ChoicedDisableGridOnMouseDown(ByVal sender As Object, ByVal e As MouseEventArgs) As Boolean
+        Dim Grid As TChoicedFactorGrid = CType(sender, TChoicedFactorGrid)
+        Dim info As DataGridView.HitTestInfo = Grid.HitTest(e.X, e.Y)
+        If info.ColumnIndex < 0 OrElse info.RowIndex < 0 Then Return False
+        Grid.CurrentCell = Grid(info.ColumnIndex, info.RowIndex)
+        Me.FPropertyGrid.SetFactor(Grid.SelectedFactor)
+        Return True
+    End Function
 
     Private Sub BtnAddFactorClick(ByVal sender As Object)
         Dim BlockFactor As TFactor = Me.GetBlockPanel.Grid.SelectedFactor
@@ -866,7 +885,7 @@ Public Class FrameChoiceFactor
     Public Sub SetWindowTheme()
         ' Reading Handle creates the tab control's window if needed; the theme call applies to
         ' that window only.
-        SetWindowTheme(TabControlBlock.Handle, "", "")
+        UxTheme.SetWindowTheme(TabControlBlock.Handle, "", "")
     End Sub
 
     Public Sub SetDefaultTabFocus()

@@ -119,7 +119,7 @@ Public Class Utility
     Function ReadString(Section As String, Ident As String, Dflt As String) As String
     Sub WriteInteger(Section As String, Ident As String, Value As Long)
     Sub WriteString(Section As String, Ident As String, Value As String)
-    Function [Get]() As TMemIniFile
+    Function Get_() As TMemIniFile
   End Interface
 
   Public Class TIniFileImpl
@@ -129,8 +129,8 @@ Public Class Utility
     Public Sub New(Filename As String)
       FiniFile = New TMemIniFile(Filename)
     End Sub
-    Function [Get]() As TMemIniFile Implements IIniFile.Get
-      [Get] = FiniFile
+    Function Get_() As TMemIniFile Implements IIniFile.Get_
+      Get_ = FiniFile
     End Function
     Function ReadInteger(Section As String, Ident As String, Dflt As Long) As Long Implements IIniFile.ReadInteger
       Return FiniFile.ReadInteger(Section, Ident, Dflt)
@@ -147,40 +147,11 @@ Public Class Utility
   End Class
 
   ''' <summary>
-  ''' Reads and writes go straight to the file through the Windows profile API; nothing is held in
+  ''' Reads and writes go straight to the file through the profile API; nothing is held in
   ''' memory, so there is nothing to flush.
   ''' </summary>
   Public Class TMemIniFile
     Private _FileName As String
-    <DllImport("KERNEL32.DLL")>
-    Private Shared Function WritePrivateProfileString(
-                                ByVal lpAppName As String,
-                                ByVal lpKeyName As String,
-                                ByVal lpString As String,
-                                ByVal lpFileName As String
-                                ) As Integer
-    End Function
-
-    <DllImport("KERNEL32.DLL", CharSet:=CharSet.Auto)>
-    Private Shared Function GetPrivateProfileString(
-                                ByVal lpAppName As String,
-                                ByVal lpKeyName As String,
-                                ByVal lpDefault As String,
-                                ByVal lpReturnedString As System.Text.StringBuilder,
-                                ByVal nSize As Integer,
-                                ByVal lpFileName As String
-                                ) As Integer
-    End Function
-
-    <DllImport("KERNEL32.DLL", CharSet:=CharSet.Auto)>
-    Private Shared Function GetPrivateProfileInt(
-                              ByVal lpAppName As String,
-                              ByVal lpKeyName As String,
-                              ByVal nDefault As Integer,
-                              ByVal lpFileName As String
-                              ) As Integer
-    End Function
-
     Public Sub New(FileName As String)
       _FileName = FileName
     End Sub
@@ -319,9 +290,6 @@ L0:
       End If
     End Function
 
-    Private Declare Function GetUserDefaultLCID Lib "KERNEL32" (
-    ) As Integer
-
     Shared Sub Load(IniFile As TMemIniFile)
       Dim Lang As Long
       Lang = IniFile.ReadInteger("UserLanguage", "UserLanguageType", -1)
@@ -374,16 +342,16 @@ L0:
 
     Shared Function ImageDir() As String
       Dim PictureDir As String = System.IO.Path.Combine(System.Windows.Forms.Application.StartupPath, "picture")
-      ' Paths end with a backslash so a file name can be appended directly; ultNone and any other
+      ' Paths end with a slash so a file name can be appended directly; ultNone and any other
       ' value use the English folder.
       If Get_Type() = TUserLanguageType.ultJapanese Then
-        ImageDir = System.IO.Path.Combine(PictureDir, "ja\")
+        ImageDir = System.IO.Path.Combine(PictureDir, "ja/")
       ElseIf Get_Type() = TUserLanguageType.ultEnglish Then
-        ImageDir = System.IO.Path.Combine(PictureDir, "en\")
+        ImageDir = System.IO.Path.Combine(PictureDir, "en/")
       ElseIf Get_Type() = TUserLanguageType.ultChinese Then
-        ImageDir = System.IO.Path.Combine(PictureDir, "cn\")
+        ImageDir = System.IO.Path.Combine(PictureDir, "cn/")
       Else
-        ImageDir = System.IO.Path.Combine(PictureDir, "en\")
+        ImageDir = System.IO.Path.Combine(PictureDir, "en/")
       End If
     End Function
 
@@ -718,6 +686,10 @@ L0:
       Init(ThousandSeparator, DecimalSeparator, IniFile)
     End Sub
 
+    Sub MakeSettings()
+      FInputFormater = New TSettingFormater(FThousandSeparator, FDecimalSeparator, MAX_PREC)
+      FOutputFormater = New TSettingFormater(FThousandSeparator, FDecimalSeparator, FPrec)
+    End Sub
     Shared Sub Init(ThousandSeparator As Char, DecimalSeparator As Char, IniFile As IIniFile)
       FFormater = New TFormater(ThousandSeparator, DecimalSeparator, LoadPrec(IniFile))
       FFormater.MakeSettings()
@@ -820,10 +792,10 @@ L0:
       Build = ABuild
       StringVersion = AStringVersion
     End Sub
-    Shared Function [Get]() As TApplicationVersionInfo
+    Shared Function Get_() As TApplicationVersionInfo
       Dim V As System.Diagnostics.FileVersionInfo
-      V = System.Diagnostics.Process.GetCurrentProcess().MainModule.FileVersionInfo
-      [Get] = New TApplicationVersionInfo(
+      V = System.Diagnostics.FileVersionInfo.GetVersionInfo(Application.ExecutablePath)
+      Get_ = New TApplicationVersionInfo(
         V.FileMajorPart,
         V.FileMinorPart,
         V.FilePrivatePart,
@@ -868,7 +840,7 @@ L0:
     ''' </summary>
     Shared Sub New()
       Dim Clsid As New Guid("0E59F1D5-1FBE-11D0-8FF2-00A0D10038BC")
-      FScriptControl = Activator.CreateInstance(Type.GetTypeFromCLSID(Clsid))
+      FScriptControl = CreateObject("MSScriptControl.ScriptControl")
       FScriptControl.Language = "VBScript"
     End Sub
     Sub New()
@@ -1011,7 +983,7 @@ L0:
       report.Render("Image", deviceInfo,
                     AddressOf CreateStream, warnings)
 
-      ' Rendering leaves each stream at its end; rewinding lets Metafile read each page from the
+      ' Rendering leaves each stream at its end; rewinding lets PrintPage read each page from the
       ' start.
       For Each stream As IO.Stream In m_streams
         stream.Position = 0
@@ -1050,7 +1022,7 @@ L0:
     End Function
 
     Private Sub PrintPage(sender As Object, ev As System.Drawing.Printing.PrintPageEventArgs)
-      Dim pageImage As New System.Drawing.Imaging.Metafile(
+      Dim pageImage As System.Drawing.Image = System.Drawing.Image.FromStream(
             m_streams(m_currentPageIndex))
       ev.Graphics.DrawImage(pageImage, ev.PageBounds)
 
