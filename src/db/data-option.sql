@@ -17,7 +17,7 @@ INSERT INTO t_option_select_master (tosm_cd, tosm_name, tosm_alert, tosm_alert_c
 (8, 'Terminal block', NULL, NULL),
 (9, 'Printed manuals', NULL, NULL),
 (10, 'Manual on CD-ROM', NULL, NULL),
-(11, 'Setup software', 'Setup software needs a PC with a USB port.', 'blue'),
+(11, 'Setup software', NULL, NULL),
 (12, 'RS232C (PC connection)', NULL, NULL),
 (13, 'RS485 (multi-axis link)', NULL, NULL);
 
