@@ -1153,7 +1153,7 @@ Public Class FormMain
 
         Dim VersionList As New List(Of String)
 
-        Dim VersionInfo As FileVersionInfo = FileVersionInfo.GetVersionInfo(Application.ExecutablePath)
+        Dim VersionInfo As FileVersionInfo = FileVersionInfo.GetVersionInfo(GetType(FormMain).Assembly.Location)
         VersionList.Add(VersionInfo.ProductName)
         VersionList.Add(Version)
         VersionList.Add(FMDBVersion)

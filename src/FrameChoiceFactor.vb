@@ -652,7 +652,6 @@ Public Class FrameChoiceFactor
             ' TabPage Create
             '
             TabPage = New TabPage("TabPage" + i.ToString)
-            Me.TabControlBlock.TabPages.Add(TabPage)
 
             If Utility.TUserLanguage.UserLanguageType = Utility.TUserLanguage.TUserLanguageType.ultEnglish Then
                 ' In English the tab shows only its image, and the caption moves to the tooltip.
@@ -663,7 +662,6 @@ Public Class FrameChoiceFactor
                 ' A missing file throws out of Initialize, since nothing here catches it.
                 Dim image As Image = Image.FromFile(ImageDir + Block.Image)
                 Me.ImageListPage.Images.Add(image)
-                image.Dispose()
             Else
                 TabPage.Text = Block.Caption
             End If
@@ -698,6 +696,7 @@ Public Class FrameChoiceFactor
 
             TabIndex += 1
             Me.FBlockPanelList.Add(BlockPanel)
+            Me.TabControlBlock.TabPages.Add(TabPage)
         Next
 
         Me.FChoicedFactorPanel = New TChoicedFactorPanel(Me.PanelChoicedFactor)

@@ -111,7 +111,7 @@ Partial Public Class TFrameChoiceMotor
     ''' This has the same record type as TMotorSearchArray above. The two names differ only by the F
     ''' prefix, so check which one a change touches.
     ''' </summary>
-    Private FMotorSearchArray(10) As TMotorSearchRecord
+    Private FMotorSearchArray(9) As TMotorSearchRecord
     Private FMotorSearchHash As TMotorSearchHash
 
     '現在選択されている、エンコーダー分解能、電源電圧、減速比の文字列

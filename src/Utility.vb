@@ -794,7 +794,7 @@ L0:
     End Sub
     Shared Function Get_() As TApplicationVersionInfo
       Dim V As System.Diagnostics.FileVersionInfo
-      V = System.Diagnostics.FileVersionInfo.GetVersionInfo(Application.ExecutablePath)
+      V = System.Diagnostics.FileVersionInfo.GetVersionInfo(GetType(TApplicationVersionInfo).Assembly.Location)
       Get_ = New TApplicationVersionInfo(
         V.FileMajorPart,
         V.FileMinorPart,

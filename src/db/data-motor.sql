@@ -354,9 +354,9 @@ End If', char(10), char(13) || char(10))),
 If Resolution > 0 Then
 Ps = Abs(P * V / Resolution) + Abs(B)
 End If', char(10), char(13) || char(10))),
- (3028, 'RollingStoppingAccuracy', replace('Ps = Abs(B)
+ (3028, 'RollingStoppingAccuracy', replace('Ps = Abs(B) * 360
 If Resolution > 0 Then
-Ps = Abs(P * 360 * V / Resolution) + Abs(B)
+Ps = Abs(P * 360 * V / Resolution) + Abs(B) * 360
 End If', char(10), char(13) || char(10)));
 
 -- Judgement texts, keyed by msg_symbol = code.
