@@ -486,9 +486,9 @@ Public Class FrameChoiceFactor
             Dim clientPoint As Point = sourceChoicedFactorGrid.PointToClient(Cursor.Position)
             Dim info As DataGridView.HitTestInfo = sourceChoicedFactorGrid.HitTest(clientPoint.X, clientPoint.Y)
             ' HitTest gives -1 outside cells, so a drop is accepted only over a real cell. The
-            ' hovered cell is selected to show where the drop lands.
+            ' hovered cell is made current (Selected alone does this only on Windows): the drop lands after it.
             If info.RowIndex >= 0 AndAlso info.RowIndex < Me.FChoicedFactorPanel.Grid.RowCount AndAlso info.ColumnIndex >= 0 AndAlso info.ColumnIndex < Me.FChoicedFactorPanel.Grid.ColumnCount Then
-                Me.FChoicedFactorPanel.Grid(info.ColumnIndex, info.RowIndex).Selected = True
+                Me.FChoicedFactorPanel.Grid.CurrentCell = Me.FChoicedFactorPanel.Grid(info.ColumnIndex, info.RowIndex)
 
                 If Me.FChoicedFactorPanel.Grid.IsAttachable(Factor) Then
                     e.Effect = DragDropEffects.All
@@ -507,7 +507,7 @@ Public Class FrameChoiceFactor
             Dim clientPoint As Point = sourceChoicedFactorGrid.PointToClient(Cursor.Position)
             Dim info As DataGridView.HitTestInfo = sourceChoicedFactorGrid.HitTest(clientPoint.X, clientPoint.Y)
             If info.RowIndex >= 0 AndAlso info.RowIndex < Me.FChoicedFactorPanel.Grid.RowCount AndAlso info.ColumnIndex >= 0 AndAlso info.ColumnIndex < Me.FChoicedFactorPanel.Grid.ColumnCount Then
-                Me.FChoicedFactorPanel.Grid(info.ColumnIndex, info.RowIndex).Selected = True
+                Me.FChoicedFactorPanel.Grid.CurrentCell = Me.FChoicedFactorPanel.Grid(info.ColumnIndex, info.RowIndex)
 
                 ' For a move inside the grid, dropping on the dragged column or on the column just
                 ' left of it is refused.

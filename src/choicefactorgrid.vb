@@ -1304,7 +1304,9 @@ END1:
 
             If isEnter Then
                 ' Enter in the grid or in the combo box sets isEnter. The selection is then pulled
-                ' back to the cell last edited instead of moving down a row.
+                ' back to the cell last edited instead of moving down a row. It is cleared first,
+                ' since Mono raises SelectionChanged again from this assignment.
+                isEnter = False
                 Me.CurrentCell = Me(cuCol, cuRow)
             End If
 
@@ -1720,17 +1722,17 @@ PaintFunc: '
 
                 If hdrStyle Then
                     ' The cell's own painting runs after the fill and text, with Background
-                    ' removed, so the custom fill is not painted over. Header cells also drop the
-                    ' focus rectangle.
+                    ' removed, so the custom fill is not painted over (SelectionBackground too: Mono
+                    ' paints it apart from Background). Header cells also drop the focus rectangle.
                     e.Paint(e.ClipBounds, _
                                  e.PaintParts And _
-                                 Not DataGridViewPaintParts.Background And _
+                                 Not DataGridViewPaintParts.Background And Not DataGridViewPaintParts.SelectionBackground And _
                                  Not DataGridViewPaintParts.Focus)
 
                 Else
                     e.Paint(e.ClipBounds, _
                                  e.PaintParts And _
-                                 Not DataGridViewPaintParts.Background)
+                                 Not DataGridViewPaintParts.Background And Not DataGridViewPaintParts.SelectionBackground)
                 End If
 
                 ' Handled stops the default painting from drawing the raw cell value over the
