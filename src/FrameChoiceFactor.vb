@@ -423,6 +423,9 @@ Public Class FrameChoiceFactor
                 Dim dropEffect As DragDropEffects
                 Dim sourceChoicedFactorGrid As TChoicedFactorGrid
                 sourceChoicedFactorGrid = TryCast(sender, TChoicedFactorGrid)
+                ' Cleared before DoDragDrop: Mono's drag loop passes a MouseMove on, which would
+                ' start a second drag from the same press.
+                Me.mouseDownPoint = System.Drawing.Point.Empty
                 ' Column 0 never starts a drag. A drag also needs a valid row and a column that
                 ' IsRemovableFactor accepts; otherwise the marking is ended without DoDragDrop.
                 If Me.FIsDraggingColumnIndex >= 1 AndAlso Me.FIsDraggingRowIndex >= 0 AndAlso sourceChoicedFactorGrid.IsRemovableFactor(Me.FIsDraggingColumnIndex) = TErrorEnum.ERROR_NONE Then
@@ -435,7 +438,6 @@ Public Class FrameChoiceFactor
                 Else
                     sourceChoicedFactorGrid.DoEndDrag()
                 End If
-                Me.mouseDownPoint = System.Drawing.Point.Empty
                 ' DoDragDrop blocks until the drop finishes or is cancelled, so the drag marking
                 ' is ended here in every case.
                 sourceChoicedFactorGrid.DoEndDrag()
@@ -535,8 +537,9 @@ Public Class FrameChoiceFactor
                 With Me.FChoicedFactorPanel.Grid
                     Dim Factor As TFactor, OldCurrentFactor As TFactor
                     ' This branch reorders factors within the chosen grid. The dragged factor is
-                    ' taken out and put back, not cloned or disposed.
-                    Factor = .DragFactor()
+                    ' taken out and put back, not cloned or disposed. It is the factor kept at the
+                    ' drag's start: under Mono the drop may come after DoDragDrop's DoEndDrag.
+                    Factor = Me.FIsDraggingFactor
                     OldCurrentFactor = .SelectedFactor
 
                     If .RemoveFactor(Factor) Then
