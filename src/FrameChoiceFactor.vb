@@ -148,8 +148,14 @@ Public Class FrameChoiceFactor
 
     Private Sub PopupMenuChoicedGridOnDeleteClick(ByVal sender As Object, ByVal e As EventArgs) Handles PopupMenuChoicedGridOnDelete.Click
         Dim Factor As TFactor
-        Factor = Me.FChoicedFactorPanel.Grid.RemoveFactor(Me.FChoicedFactorPanel.Grid.CurrentCell.ColumnIndex)
-        Me.RemoeFactor(Factor)
+        ' A refused removal throws with NOT_REMOVE_FACTOR's text, shown here as BtnRemoveFactorClick
+        ' does (left unhandled, Mono's application framework closes the program).
+        Try
+            Factor = Me.FChoicedFactorPanel.Grid.RemoveFactor(Me.FChoicedFactorPanel.Grid.CurrentCell.ColumnIndex)
+            Me.RemoeFactor(Factor)
+        Catch ex As Exception
+            TrMessageDlg.MessageDlgEx(ex.Message, Windows.Forms.MessageBoxIcon.Exclamation, Windows.Forms.MessageBoxButtons.OK, 0)
+        End Try
     End Sub
 
     Private Sub PopupMenuChoicedGridOnCutClick(ByVal sender As Object, ByVal e As EventArgs) Handles PopupMenuChoicedGridOnCut.Click
