@@ -305,9 +305,10 @@ Public Class InputPatternGrid
                 LabelFmt)
 
             ' 描画するセル内容の定義（背景を除く）
-            PartsToDraw = Ev.PaintParts And (Not DataGridViewPaintParts.Background)
+            PartsToDraw = Ev.PaintParts And (Not (DataGridViewPaintParts.Background Or DataGridViewPaintParts.SelectionBackground))
             ' Background is excluded so the default paint adds borders and other parts over the
-            ' custom fill. Handled then stops the grid from painting the cell again.
+            ' custom fill (SelectionBackground too: Mono paints it apart from Background). Handled
+            ' then stops the grid from painting the cell again.
             Ev.Paint(Ev.ClipBounds, PartsToDraw)
 
             ' 描画済と通知
@@ -417,7 +418,7 @@ Public Class InputPatternGrid
             Ev.Graphics.DrawString(LabelStr, Ev.CellStyle.Font, ForeBrushS, DrawRect, LabelFmt)
 
             ' 描画するセル内容の定義（背景を除く）
-            PartsToDraw = Ev.PaintParts And (Not DataGridViewPaintParts.Background)
+            PartsToDraw = Ev.PaintParts And (Not (DataGridViewPaintParts.Background Or DataGridViewPaintParts.SelectionBackground))
             Ev.Paint(Ev.ClipBounds, PartsToDraw)
 
             ' 描画済と通知
@@ -470,7 +471,7 @@ Public Class InputPatternGrid
                 LabelFmt)
 
             ' 描画するセル内容の定義（背景を除く）
-            PartsToDraw = Ev.PaintParts And (Not DataGridViewPaintParts.Background)
+            PartsToDraw = Ev.PaintParts And (Not (DataGridViewPaintParts.Background Or DataGridViewPaintParts.SelectionBackground))
             Ev.Paint(Ev.ClipBounds, PartsToDraw)
 
             ' 描画済と通知
@@ -802,6 +803,8 @@ Public Class InputPatternGrid
             Else
                 Me.FSelectedRows.Clear()
             End If
+            ' Mono's grid never shows a cell's own menu; the grid's menu follows the pressed cell's.
+            Me.ContextMenuStrip = If(Col >= 0 AndAlso Row >= 0, Me.Item(Col, Row).ContextMenuStrip, Nothing)
             ' Painting reads FSelectedRows, so a repaint is needed to show the new selection.
             Me.Refresh()
         End Sub
