@@ -2049,6 +2049,18 @@ Public Class FormMain
                 If Not FrameChoiceFactor.CheckInputData() Then
                     e.Cancel = True
                 End If
+            Case 1
+                ' The pattern is checked here too: Mono raises Selected before it shows the new
+                ' page, so selecting tab 1 again from there leaves the other page showing. Mono
+                ' also gives the grid no focus back after the message.
+                Try
+                    FrameInputPattern.GetCurrentGrid.GridData.Check
+                    FrameInputPattern.CheckModulus
+                Catch ex As System.Exception
+                    TrMessageDlg.MessageDlgEx(ex.Message, MessageBoxIcon.Exclamation, MessageBoxButtons.OK, 0)
+                    e.Cancel = True
+                    FrameInputPattern.GetCurrentGrid.Focus()
+                End Try
         End Select
     End Sub
 #End Region
