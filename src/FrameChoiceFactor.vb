@@ -169,10 +169,7 @@ Public Class FrameChoiceFactor
                 Dim Factor As TFactor
                 Factor = .RemoveFactor(.CurrentCell.ColumnIndex)
 
-                If Not IsNothing(Factor) Then
-                    Me.FPropertyGrid.SetFactor(Nothing)
-                    Factor.Dispose()
-                End If
+                Me.RemoeFactor(Factor)
             End If
         End With
     End Sub
@@ -192,6 +189,8 @@ Public Class FrameChoiceFactor
                 Factor = Factor.Clone
                 If .InsertFactor(Factor) Then
                     Me.FPropertyGrid.SetFactor(Factor)
+                    FormMain.ChangeAdjudicationData()
+                    If Factor.Verticality Then FormMain.AddVerticalityFactor()
                 End If
             End If
         End With
@@ -558,6 +557,7 @@ Public Class FrameChoiceFactor
                         ' InsertFactor receives no index here; the current cell set just above is
                         ' what changes before the insert.
                         .InsertFactor(Factor)
+                        FormMain.ChangeAdjudicationData()
                     End If
 
                 End With
