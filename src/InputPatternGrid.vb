@@ -927,8 +927,9 @@ Public Class InputPatternGrid
             Me.Cursor = Cursors.WaitCursor
 
 
-            ' Only the unit row uses the combo box.
-            If Me.FComboBoxRow = 1 Then
+            ' Only the unit row uses the combo box, and only the grid that showed it acts: the four
+            ' grids share one box, and the handlers of grids shown earlier stay attached.
+            If Me.FComboBoxRow = 1 AndAlso Me.FComboBox.Parent Is Me Then
 
                 'リストNOにセットしたので修正2014/3/20
                 Measure = CType(CType(Me.FComboBox.SelectedItem, DictionaryEntry).Key, TMeasure)
