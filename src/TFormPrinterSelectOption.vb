@@ -198,11 +198,9 @@ Partial Public Class TFormPrinterSelectOption
                     For Each csv_value In Value.GetValues("ComboBoxSelectPaperSize")
                         ComboBoxSelectPaperSize.Items.Add(csv_value)
                     Next
-                    ComboBoxSelectPaperSize.Items.Add("A4")
-                    ComboBoxSelectPaperSize.Items.Add("Letter")
                     ComboBoxSelectPaperSize.Text = String.Join("", Value.GetValues("ComboBoxSelectPaperSize"))
-                    ' Overrides the Text set above. Index 0 is the first table entry, or "A4" when
-                    ' the table has none.
+                    ' Overrides the Text set above. The table rows are the sizes in GetPageSize's
+                    ' order (A4, Letter), so index 0 is A4.
                     ComboBoxSelectPaperSize.SelectedIndex = 0
                 Else
                     LabelSelectPaperSize.Visible = False

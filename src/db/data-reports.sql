@@ -114,15 +114,15 @@ INSERT INTO s_message (msg_cd, msg_class, msg_control, msg_value) VALUES
   (5219, 'form_printer_block_pattern', 'BacklashValue', 'Backlash'),
   (5220, 'form_printer_block_pattern', 'WAout', 'Mass WA'),
   (5221, 'form_printer_block_pattern', 'WJout', 'Inertia mass WJ'),
-  (5222, 'form_printer_block_pattern', 'Uout', 'Friction coefficient U'),
-  (5223, 'form_printer_block_pattern', 'Hout', 'Height H'),
-  (5224, 'form_printer_block_pattern', 'Fout', 'Force F'),
+  (5222, 'form_printer_block_pattern', 'Uout', 'Starting force U'),
+  (5223, 'form_printer_block_pattern', 'Hout', 'Holding force H'),
+  (5224, 'form_printer_block_pattern', 'Fout', 'Friction force F'),
   (5225, 'form_printer_block_pattern', 'Vout', 'Speed V'),
   (5226, 'form_printer_block_pattern', 'JLout', 'Load inertia JL'),
   (5227, 'form_printer_block_pattern', 'TFout', 'Friction torque TF'),
-  (5228, 'form_printer_block_pattern', 'TUout', 'External torque TU'),
+  (5228, 'form_printer_block_pattern', 'TUout', 'Starting torque TU'),
   (5229, 'form_printer_block_pattern', 'THout', 'Holding torque TH'),
-  (5230, 'form_printer_block_pattern', 'Aout', 'Acceleration A'),
+  (5230, 'form_printer_block_pattern', 'Aout', 'Backlash A'),
   (5231, 'form_printer_block_pattern', 'Bout', 'Backlash B');
 
 -- Torque report: %s titles and comments are filled by the program, %% prints as %.
