@@ -764,6 +764,7 @@ Public Class FormMain
                     ' of the loaded last factor.
                     FrameChoiceFactor.SetStatus(CType(NodeList.Item(0), System.Xml.XmlElement), FXMLDocument)
                     FrameInputPattern.SetBehavior(CalcDischarge.TCalcCarryValue.Get_.GetLastFactorBehavior)
+                    FFrameChoiceMotor.SetLastFactorBehavior(CalcDischarge.TCalcCarryValue.Get_.GetLastFactorBehavior)
                 End If
 
                 NodeList = RootElement.GetElementsByTagName(XML_CONST.XML_PATTERN_INPUT)
@@ -1596,7 +1597,7 @@ Public Class FormMain
 
     Private Sub ActionMenuOptionDrivePatternExecute(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuOptionDrivePattern.Click
         Dim s As String = FrameInputPattern.GetDrivePatternText()
-        If TFormDebug.Text = "" Then
+        If TFormDebug.IsDisposed Then
             TFormDebug = New UnitFormDebug.TFormDebug
             TFormDebug.CreateWindow()
         End If
@@ -1617,7 +1618,7 @@ Public Class FormMain
             ' EditInputSupply must hold a number. Other text makes CType raise, and with no Catch
             ' here the exception leaves the handler.
             CalcDischarge.TCalcDischarge.Get_().Adjudication(FCommitMotor, L, CType(FFrameChoiceMotor.EditInputSupply.Text, Double))
-            If TFormDebug.Text = "" Then
+            If TFormDebug.IsDisposed Then
                 TFormDebug = New UnitFormDebug.TFormDebug
                 TFormDebug.CreateWindow()
             End If

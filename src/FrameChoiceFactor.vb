@@ -855,7 +855,7 @@ Public Class FrameChoiceFactor
             "error", MessageBoxButtons.OK, _
                       MessageBoxIcon.Error)
         End Try
-        If FormMain.TFormDebug.Text = "" Then
+        If FormMain.TFormDebug.IsDisposed Then
             FormMain.TFormDebug = New TFormDebug
             FormMain.TFormDebug.CreateWindow()
         End If
