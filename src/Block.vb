@@ -1993,7 +1993,6 @@ Public Class Block
                 FPicture = TFactorImage.GetInstance().UpdatePicture(FImageFile)
                 FSelectedPicture = TFactorImage.GetInstance().UpdatePicture(FSelectedImageFile)
                 FDragedPicture = TFactorImage.GetInstance().UpdatePicture(FDragedImageFile)
-                FDragedGearPicture = TFactorImage.GetInstance().UpdatePicture(FDragedGearImageFile)
             End If
 
         End Sub

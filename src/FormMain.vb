@@ -2094,7 +2094,12 @@ Public Class FormMain
                 FileName = System.IO.Path.Combine(Application.StartupPath, FileName)
             End If
 
-            Process.Start(FileName)
+            Try
+                Process.Start(FileName)
+            Catch ex As System.ComponentModel.Win32Exception When Environment.OSVersion.Platform = PlatformID.Unix
+                ' Mono runs no desktop handler for a document or URL itself: hand it to xdg-open.
+                Process.Start("xdg-open", """" & FileName & """")
+            End Try
 
         End With
 
