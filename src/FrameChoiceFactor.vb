@@ -83,13 +83,13 @@ Public Class FrameChoiceFactor
 
         cap = tp.Text
 
-        sf = New Drawing.StringFormat(Drawing.StringFormatFlags.DirectionVertical)
-        sf.FormatFlags = Drawing.StringFormatFlags.DirectionVertical
+        sf = New Drawing.StringFormat()
         sf.LineAlignment = Drawing.StringAlignment.Center
         sf.Alignment = Drawing.StringAlignment.Center
-        ' LineLimit draws only whole lines, so a caption too long for the tab is cut at a line
-        ' boundary. Text runs vertically because the tabs sit on the left.
-        sf.FormatFlags = sf.FormatFlags Or (Drawing.StringFormatFlags.LineLimit)
+        ' NoWrap keeps the caption on one line, cut at the tab's end when too long (LineLimit drew
+        ' nothing where a CJK font's line is taller than the tab is wide). Text runs vertically
+        ' because the tabs sit on the left.
+        sf.FormatFlags = sf.FormatFlags Or (Drawing.StringFormatFlags.NoWrap)
 
         If Utility.TUserLanguage.UserLanguageType = Utility.TUserLanguage.TUserLanguageType.ultEnglish Then
             ' Images are read by tab index, in the order Initialize added them.
@@ -121,7 +121,12 @@ Public Class FrameChoiceFactor
         ''
         ''string set.
         ''
-        e.Graphics.DrawString(cap, font, brush, e.Bounds, sf)
+        ' Turned a quarter clockwise, as the DirectionVertical flag lays it out (Mono draws nothing
+        ' with that flag).
+        e.Graphics.TranslateTransform(e.Bounds.Right, e.Bounds.Top)
+        e.Graphics.RotateTransform(90)
+        e.Graphics.DrawString(cap, font, brush, New Drawing.RectangleF(0, 0, e.Bounds.Height, e.Bounds.Width), sf)
+        e.Graphics.ResetTransform()
         brush.Dispose()
 
     End Sub
