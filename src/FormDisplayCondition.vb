@@ -47,11 +47,12 @@ Partial Public Class FormDisplayCondition
             If ARow = 0 Then
                 Me.Rows.Item(ARow).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
                 Me.Item(ACol, ARow).ReadOnly = True
-                ' Any caption repaint drops the current cell, so a caption never stays current.
-                Me.CurrentCell = Nothing
+                ' A caption repaint drops the current cell when it is that caption, so a caption
+                ' never stays current (Mono repaints captions while a value cell is edited).
+                If Me.CurrentCell Is Me.Item(ACol, ARow) Then Me.CurrentCell = Nothing
             ElseIf ACol = 0 Then
                 Me.Item(ACol, ARow).ReadOnly = True
-                Me.CurrentCell = Nothing
+                If Me.CurrentCell Is Me.Item(ACol, ARow) Then Me.CurrentCell = Nothing
             Else
                 Me.Columns(ACol).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
                 Exit Sub

@@ -2001,9 +2001,9 @@ Public Class FormMain
                     FrameSelectOptionDetail.Load_(ADOQueryMotor)
                 End If
 
-                ' A search runs only for a project without a file while LoadingStatus is still
-                ' set. Clearing the flag first makes it run once.
-                If FConfigFileName.Length = 0 And FFrameChoiceMotor.LoadingStatus Then
+                ' A search runs once while LoadingStatus is still set from Initialize (also when the
+                ' project was saved before this tab was first shown). Clearing the flag first makes it run.
+                If FFrameChoiceMotor.LoadingStatus Then
                     FFrameChoiceMotor.LoadingStatus = False
                     FFrameChoiceMotor.SearchMotor()
                 End If

@@ -116,6 +116,8 @@ Public Class FormMotorDetail
             GridMotorCalc.Name = "GridMotorCalc"
             GridMotorCalc.Parent = PanelMotorCalc
             GridMotorCalc.ColumnCount = 10
+            ' No new-row: Mono shows no values in it, so its last row (regeneration) stayed blank.
+            GridMotorCalc.AllowUserToAddRows = False
             GridMotorCalc.RowCount = 8
             AddHandler GridMotorCalc.CellPainting, AddressOf GridMotorBaseDrawCell
             ' Sized to the panel once instead of docked, so it does not follow later panel
@@ -146,6 +148,7 @@ Public Class FormMotorDetail
             GridMotorOpt.Name = "GridMotorOpt"
             GridMotorOpt.Parent = PanelMotorOpt
             GridMotorOpt.ColumnCount = 5
+            GridMotorOpt.AllowUserToAddRows = False
             GridMotorOpt.RowCount = 2
             ' Takes PanelMotorCalc's width; both panels are 637 wide in the designer.
             GridMotorOpt.Width = PanelMotorCalc.Width

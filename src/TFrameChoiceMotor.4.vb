@@ -65,6 +65,7 @@ Partial Public Class TFrameChoiceMotor
     End Sub
     Private Sub ListBoxMotorSeries_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ListBoxMotorSeries.Click
         ListBoxMotorSeriesClick(sender)
+        ComboBoxEncoderChange(sender)
     End Sub
 
     ''' <summary>

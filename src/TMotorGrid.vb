@@ -759,14 +759,14 @@ Handles Me.CellPainting
            End Select
 
            ' Background and text are drawn first. The default paint is then told to skip the
-           ' background so it does not cover them, and Handled stops the grid from painting the
-           ' cell again.
+           ' background and the selection background (Mono paints the latter on its own) so they
+           ' do not cover them, and Handled stops the grid from painting the cell again.
            eGridPaint.Graphics.FillRectangle(bsb, eGridPaint.CellBounds)
            SF.LineAlignment = StringAlignment.Center
            SF.Alignment = StringAlignment.Center
            SF.Trimming = StringTrimming.Character
            eGridPaint.Graphics.DrawString(Buf, Me.DefaultCellStyle.Font, FG, eGridPaint.CellBounds, SF)
-           PaintParts = eGridPaint.PaintParts And Not DataGridViewPaintParts.Background
+           PaintParts = eGridPaint.PaintParts And Not DataGridViewPaintParts.Background And Not DataGridViewPaintParts.SelectionBackground
            eGridPaint.Paint(eGridPaint.ClipBounds, PaintParts)
            eGridPaint.Handled = True
 
