@@ -238,17 +238,18 @@ Friend Class TMotorGrid
 
 
 	''' <summary>
-	''' Returns the motor of the last selected row. It returns Nothing when the list is empty or
-	''' the row is a heading row. With no selected row the index stays 0, which also gives
-	''' Nothing.
+	''' Returns the motor of the last selected motor row. It returns Nothing when the list is empty
+	''' or no motor row is selected (the index then stays 0).
 	''' </summary>
 	Public Function GetSelectedMotor() As TMotor
 		Dim Row As DataGridViewRow
 		Dim CurrentRowIndex As Integer
 
+		' Heading rows are skipped: Mono lists the selected rows in the order they were selected,
+		' so the heading row that SetDefultFocus selects last would otherwise hide the motor row.
 		For Each Row In Me.SelectedRows
 			Console.WriteLine(Row.Index)
-			CurrentRowIndex = Row.Index
+			If Row.Index > 1 Then CurrentRowIndex = Row.Index
 		Next
 
 		If FMotorList.Count = 0 Then Return Nothing
