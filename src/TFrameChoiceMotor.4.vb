@@ -65,7 +65,7 @@ Partial Public Class TFrameChoiceMotor
     End Sub
     Private Sub ListBoxMotorSeries_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ListBoxMotorSeries.Click
         ListBoxMotorSeriesClick(sender)
-        ComboBoxEncoderChange(sender)
+        ComboBoxEncoderChange(sender)   ' as after a function click: the new series' encoder and position range
     End Sub
 
     ''' <summary>
