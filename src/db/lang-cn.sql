@@ -1,9 +1,9 @@
--- Chinese (simplified) texts of Renbebex3_1Cn.mdb, applied after schema.sql and data-*.sql (Elvira.vbproj MakeDatabases).
--- Font with the Chinese glyphs (Debian: fonts-wqy-microhei; its lines fit the 15-pixel labels, those of Noto Sans CJK do
--- not and leave them blank under Mono) and its charset; then every readable s_message text by its
--- English text (numbers, units, widths, file names and bare placeholders are not listed and stay), the rows
--- whose English text means something else elsewhere by msg_cd, and the CSV templates (cells only; keys, commas
--- and line breaks as in English); last the machine block names of the element tabs.
+-- Chinese (simplified) texts of db/Renbebex3_1Cn.mdb, applied after schema.sql and data-*.sql (Elvira.vbproj MakeDatabases).
+-- The font (Debian: fonts-wqy-microhei; with a font of taller lines, e.g. Noto Sans CJK, Mono leaves the 15-pixel
+-- labels blank) and its charset; every readable s_message text by its English text (numbers, units, widths,
+-- file names and bare placeholders are not listed and stay); by msg_cd the rows whose English text means another
+-- thing elsewhere, and the CSV templates (cells only; keys, commas and line breaks as in English); the machine
+-- block names shown on the element tabs.
 UPDATE s_config SET cfg_name = 'WenQuanYi Micro Hei' WHERE cfg_class = 'font_name';
 UPDATE s_config SET cfg_value = 134 WHERE cfg_class = 'font_charset';
 WITH t(en, tr) AS (VALUES
