@@ -24,7 +24,6 @@ Public Class TFrameOptionMeasure
 
         Me.ComboBoxValue.Location = New Point(158, 8)
         Me.ComboBoxValue.Size = New Size(150, 20)
-        Me.ComboBoxValue.ItemHeight = 12                        '高さ
 
     End Sub
 
@@ -43,7 +42,6 @@ Public Class TFrameOptionMeasure
 
         Me.ComboBoxValue.Location = New Point(292, 3)
         Me.ComboBoxValue.Size = New Size(90, 21)
-        Me.ComboBoxValue.ItemHeight = 13                        '高さ
 
     End Sub
 
@@ -57,7 +55,6 @@ Public Class TFrameOptionMeasure
 
         Me.ComboBoxValue.Location = New Point(158, 8)
         Me.ComboBoxValue.Size = New Size(150, 20)
-        Me.ComboBoxValue.ItemHeight = 12                        '高さ
 
     End Sub
 
