@@ -819,6 +819,8 @@ Public Class FormMain
                 End If
 
                 NodeList = RootElement.GetElementsByTagName(XML_CONST.XML_FRAME_OPTION_DETAIL)
+                ' SetStatus restores the option comment only with a motor; the previous project's goes first.
+                FrameSelectOptionDetail.MemoComment.Text = ""
                 If NodeList.Count > 0 Then
                     FrameSelectOptionDetail.SetStatus(CType(NodeList.Item(0), System.Xml.XmlElement), FXMLDocument)
                 End If

@@ -95,7 +95,7 @@ Public Class FileTests
         Assert.True(PatternValues().All(Function(V) V = 0))
         Assert.Null(P.Main.CommitMotor)
         Assert.Equal(Member(Frame, "FLabelStoppingAccuracyMeasureRolling"), Frame.LabelStoppingAccuracymm.Text)
-        Assert.Equal({Member(P.Main, "FBaseCaption"), ""}, {P.Main.Text, P.Main.MotorPrintEditHeader})
+        Assert.Equal({Member(P.Main, "FBaseCaption"), "", ""}, {P.Main.Text, P.Main.MotorPrintEditHeader, Detail.MemoComment.Text})
 
         Dim Doc = CType(Member(P.Main, "FXMLDocument"), XmlDocument)
         Doc.Load(FileName)
