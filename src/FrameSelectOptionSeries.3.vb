@@ -15,7 +15,7 @@ Imports Elvira.XML_CONST
 Partial Public Class FrameSelectOptionSeries
     Inherits System.Windows.Forms.UserControl
 
-    Private Sub ComboBoxMotorFunctionChange(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBoxMotorFunction.TextChanged
+    Private Sub ComboBoxMotorFunctionChange(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBoxMotorFunction.SelectedIndexChanged
         ' This relies on combo item order matching FMotorFunctionList order, and likewise for
         ' series further down.
         Dim MotorFunction As TMotorFunction = DirectCast(FMotorFunctionList(ComboBoxMotorFunction.SelectedIndex), TMotorFunction)

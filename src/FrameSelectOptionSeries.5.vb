@@ -136,14 +136,9 @@ Partial Public Class FrameSelectOptionSeries
         MotorList = TMotor.GetMotorList(FQuery)
         FQuery.DatasetClear()
         FQuery.SQLClear()
-        ' No row for this motor and amp together means an illegal pairing. No per-part lookup is
-        ' made in that case.
-        If MotorList.Count = 0 Then
-            seOptionError = OptionChoice.TSelectOptionError.oeIllegalParing
-            Return seOptionError
-        End If
-
-        If FormMain.intProductType = 2 Then
+        ' No row for this motor and amp together: the lookups further down find which part is
+        ' unknown or which supply does not fit, and report the pairing itself last.
+        If FormMain.intProductType = 2 AndAlso MotorList.Count <> 0 Then
 
             ' Only the first row decides whether a gear head is required.
             If MotorList(0).GearHeadPrice <> 0 Then
@@ -159,8 +154,7 @@ Partial Public Class FrameSelectOptionSeries
                 EditDIGearHeadPrice.Text = ""
             End If
         End If
-        ' If no amp radio button is checked, the code returns oeELSE, but only after the pairing
-        ' check has passed.
+        ' If no amp radio button is checked, the code returns oeELSE.
         If IsNothing(asPhase) Then
             Return seOptionError
         End If

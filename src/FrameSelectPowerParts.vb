@@ -1012,7 +1012,7 @@ Partial Public Class FrameSelectPowerParts
     End Sub
 
     Private _
-    Sub ComboBoxMotorFunctionChange(ByVal sender As Object, ByVal e As System.EventArgs) Handles ComboBoxMotorFunction.TextChanged
+    Sub ComboBoxMotorFunctionChange(ByVal sender As Object, ByVal e As System.EventArgs) Handles ComboBoxMotorFunction.SelectedIndexChanged
         'ComboBoxMotorFunction  Value Change Check
         If sender Is Nothing Then
             ' Calls from code pass Nothing as sender and stop here, without reading the selection
@@ -1706,7 +1706,8 @@ Partial Public Class FrameSelectPowerParts
     ''' <summary>
     ''' Checks the typed motor and amplifier models against the visible functions. Empty input shows
     ''' a message and returns oeELSE. A matching pair fills the direct list, enables
-    ''' ButtonDISelectOption and returns oeNONE. No match returns oeIllegalParing.
+    ''' ButtonDISelectOption and returns oeNONE. No match returns oeNotFoundMotor, oeNotFoundApm or
+    ''' oeIllegalParing.
     ''' </summary>
     Public Function CheckError() As OptionChoice.TSelectOptionError
         Dim AmpModel As String = ""
@@ -1811,8 +1812,6 @@ Partial Public Class FrameSelectPowerParts
                 Result = ErrorCode
                 Return Result
             End If
-            Result = OptionChoice.TSelectOptionError.oeIllegalParing
-            Return Result
         Catch ex As Exception
             MessageBox.Show(ex.Message(), "UnitFrameSelectPowerparts.vb: FrameSelectPowerParts.CheckError")
         Finally
@@ -1824,8 +1823,8 @@ Partial Public Class FrameSelectPowerParts
 
         ' Search the reason why no motor was found
         FromList = New List(Of String)
-        ' Reached only when the lookup above threw, because both of its result paths return.
-        ' Checks first that the motor model exists, then the amplifier model.
+        ' Checks first that the motor model exists, then the amplifier model. When both exist,
+        ' the pairing itself is reported.
         Dim Sql As System.Text.StringBuilder
         Dim I, J As Integer
         Try
@@ -1896,6 +1895,7 @@ Partial Public Class FrameSelectPowerParts
             MessageBox.Show(ex.Message(), "UnitFrameSelectOptionSeries.vb: FrameSelectOptionSeries.CheckError2")
         End Try
 
+        If ErrorCode = OptionChoice.TSelectOptionError.oeNONE Then ErrorCode = OptionChoice.TSelectOptionError.oeIllegalParing
         Return ErrorCode
     End Function
 

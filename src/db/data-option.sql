@@ -8,10 +8,11 @@
 -- for brushless motors (s_config product_type 2), which the catalogue does not have.
 -- s_message rows use msg_cd 4001-4499.
 
--- connector / combo entries (plain ids: none of the special ids of the code is used)
+-- connector / combo entries (plain ids: no connector uses one of the special ids of the code)
 INSERT INTO t_option_select_master (tosm_cd, tosm_name, tosm_alert, tosm_alert_color) VALUES
 (1, 'Cable set', NULL, NULL),
 (2, 'Connector kit', 'Connector kits need a crimping tool (not included).', 'blue'),
+(3, 'No cable length', NULL, NULL), -- the length combo reads its entry's alert here by mocl_cd: mocl 3 "-"
 (5, 'Battery box (absolute encoder)', 'The absolute encoder needs a backup battery.', 'red'),
 (7, 'I/O connector kit', NULL, NULL),
 (8, 'Terminal block', NULL, NULL),
@@ -19,7 +20,9 @@ INSERT INTO t_option_select_master (tosm_cd, tosm_name, tosm_alert, tosm_alert_c
 (10, 'Manual on CD-ROM', NULL, NULL),
 (11, 'Setup software', NULL, NULL),
 (12, 'RS232C (PC connection)', NULL, NULL),
-(13, 'RS485 (multi-axis link)', NULL, NULL);
+(13, 'RS485 cable 0.5 m', NULL, NULL),
+(14, 'RS485 cable 1 m', NULL, NULL),
+(15, 'RS485 terminating plug', NULL, NULL);
 
 -- option parts: movm_cd ascends in display order inside every option list
 INSERT INTO m_option_value_master (movm_cd, movm_title, movm_name, movm_price, movm_message) VALUES
@@ -172,15 +175,18 @@ INSERT INTO t_option_rs232c_select (to2s_cd, to2s_msv_cd, to2s_tosm_cd) VALUES
 INSERT INTO m_option_rs232c_value (mo2v_cd, mo2v_to2s_cd, mo2v_movm_cd, mo2v_default_check, mo2v_disable) VALUES
 (1, 1, 151, 0, 0), (2, 2, 151, 0, 0), (3, 3, 151, 0, 0), (4, 4, 151, 0, 0), (5, 5, 151, 0, 0), (6, 6, 151, 0, 0),
 (7, 7, 151, 0, 0), (8, 8, 151, 0, 0), (9, 9, 151, 0, 0), (10, 10, 151, 0, 0);
+-- one RS485 part per combo entry: the RS485 panel holds one box
 INSERT INTO t_option_rs485_select (to4s_cd, to4s_msv_cd, to4s_tosm_cd) VALUES
-(1, 1, 13), (2, 2, 13), (3, 3, 13), (4, 4, 13), (5, 5, 13), (6, 6, 13), (7, 7, 13), (8, 8, 13),
-(9, 9, 13), (10, 10, 13);
+(1, 1, 13), (2, 1, 14), (3, 1, 15), (4, 2, 13), (5, 2, 14), (6, 2, 15), (7, 3, 13), (8, 3, 14),
+(9, 3, 15), (10, 4, 13), (11, 4, 14), (12, 4, 15), (13, 5, 13), (14, 5, 14), (15, 5, 15), (16, 6, 13),
+(17, 6, 14), (18, 6, 15), (19, 7, 13), (20, 7, 14), (21, 7, 15), (22, 8, 13), (23, 8, 14), (24, 8, 15),
+(25, 9, 13), (26, 9, 14), (27, 9, 15), (28, 10, 13), (29, 10, 14), (30, 10, 15);
 INSERT INTO m_option_rs485_value (mo4v_cd, mo4v_to4s_cd, mo4v_movm_cd, mo4v_default_check, mo4v_disable) VALUES
-(1, 1, 152, 0, 0), (2, 1, 153, 0, 0), (3, 1, 154, 0, 0), (4, 2, 152, 0, 0), (5, 2, 153, 0, 0), (6, 2, 154, 0, 0),
-(7, 3, 152, 0, 0), (8, 3, 153, 0, 0), (9, 3, 154, 0, 0), (10, 4, 152, 0, 0), (11, 4, 153, 0, 0), (12, 4, 154, 0, 0),
-(13, 5, 152, 0, 0), (14, 5, 153, 0, 0), (15, 5, 154, 0, 0), (16, 6, 152, 0, 0), (17, 6, 153, 0, 0), (18, 6, 154, 0, 0),
-(19, 7, 152, 0, 0), (20, 7, 153, 0, 0), (21, 7, 154, 0, 0), (22, 8, 152, 0, 0), (23, 8, 153, 0, 0), (24, 8, 154, 0, 0),
-(25, 9, 152, 0, 0), (26, 9, 153, 0, 0), (27, 9, 154, 0, 0), (28, 10, 152, 0, 0), (29, 10, 153, 0, 0), (30, 10, 154, 0, 0);
+(1, 1, 152, 0, 0), (2, 2, 153, 0, 0), (3, 3, 154, 0, 0), (4, 4, 152, 0, 0), (5, 5, 153, 0, 0), (6, 6, 154, 0, 0),
+(7, 7, 152, 0, 0), (8, 8, 153, 0, 0), (9, 9, 154, 0, 0), (10, 10, 152, 0, 0), (11, 11, 153, 0, 0), (12, 12, 154, 0, 0),
+(13, 13, 152, 0, 0), (14, 14, 153, 0, 0), (15, 15, 154, 0, 0), (16, 16, 152, 0, 0), (17, 17, 153, 0, 0), (18, 18, 154, 0, 0),
+(19, 19, 152, 0, 0), (20, 20, 153, 0, 0), (21, 21, 154, 0, 0), (22, 22, 152, 0, 0), (23, 23, 153, 0, 0), (24, 24, 154, 0, 0),
+(25, 25, 152, 0, 0), (26, 26, 153, 0, 0), (27, 27, 154, 0, 0), (28, 28, 152, 0, 0), (29, 29, 153, 0, 0), (30, 30, 154, 0, 0);
 
 -- CAD page links: lina = m_motor_price.mmp_model (TMotor.Model) and m_amplifier_price.map_model (TMotor.Amplifier1)
 INSERT INTO t_partcommunity_url (url_cd, lina, path1, mmf_cd, url) VALUES
