@@ -16,8 +16,9 @@ Partial Public Class FrameSelectOptionSeries
     Inherits System.Windows.Forms.UserControl
 
     Private Sub ComboBoxMotorFunctionChange(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBoxMotorFunction.SelectedIndexChanged
-        ' This relies on combo item order matching FMotorFunctionList order, and likewise for
-        ' series further down.
+        ' SelectedIndexChanged, as Mono raises no TextChanged for a drop-down list. This relies
+        ' on combo item order matching FMotorFunctionList order, and likewise for series further
+        ' down.
         Dim MotorFunction As TMotorFunction = DirectCast(FMotorFunctionList(ComboBoxMotorFunction.SelectedIndex), TMotorFunction)
         Dim TempSeries As TMotorSeries
         Dim iCount As Integer

@@ -1013,7 +1013,7 @@ Partial Public Class FrameSelectPowerParts
 
     Private _
     Sub ComboBoxMotorFunctionChange(ByVal sender As Object, ByVal e As System.EventArgs) Handles ComboBoxMotorFunction.SelectedIndexChanged
-        'ComboBoxMotorFunction  Value Change Check
+        'ComboBoxMotorFunction  Value Change Check (SelectedIndexChanged: Mono raises no TextChanged for a drop-down list)
         If sender Is Nothing Then
             ' Calls from code pass Nothing as sender and stop here, without reading the selection
             ' or refilling the series list.
