@@ -764,6 +764,7 @@ Public Class FormMain
                     ' of the loaded last factor.
                     FrameChoiceFactor.SetStatus(CType(NodeList.Item(0), System.Xml.XmlElement), FXMLDocument)
                     FrameInputPattern.SetBehavior(CalcDischarge.TCalcCarryValue.Get_.GetLastFactorBehavior)
+                    FFrameChoiceMotor.SetLastFactorBehavior(CalcDischarge.TCalcCarryValue.Get_.GetLastFactorBehavior)
                 End If
 
                 NodeList = RootElement.GetElementsByTagName(XML_CONST.XML_PATTERN_INPUT)
@@ -818,6 +819,8 @@ Public Class FormMain
                 End If
 
                 NodeList = RootElement.GetElementsByTagName(XML_CONST.XML_FRAME_OPTION_DETAIL)
+                ' SetStatus restores the option comment only with a motor; the previous project's goes first.
+                FrameSelectOptionDetail.MemoComment.Text = ""
                 If NodeList.Count > 0 Then
                     FrameSelectOptionDetail.SetStatus(CType(NodeList.Item(0), System.Xml.XmlElement), FXMLDocument)
                 End If
@@ -1596,7 +1599,7 @@ Public Class FormMain
 
     Private Sub ActionMenuOptionDrivePatternExecute(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuOptionDrivePattern.Click
         Dim s As String = FrameInputPattern.GetDrivePatternText()
-        If TFormDebug.Text = "" Then
+        If TFormDebug.IsDisposed Then
             TFormDebug = New UnitFormDebug.TFormDebug
             TFormDebug.CreateWindow()
         End If
@@ -1617,7 +1620,7 @@ Public Class FormMain
             ' EditInputSupply must hold a number. Other text makes CType raise, and with no Catch
             ' here the exception leaves the handler.
             CalcDischarge.TCalcDischarge.Get_().Adjudication(FCommitMotor, L, CType(FFrameChoiceMotor.EditInputSupply.Text, Double))
-            If TFormDebug.Text = "" Then
+            If TFormDebug.IsDisposed Then
                 TFormDebug = New UnitFormDebug.TFormDebug
                 TFormDebug.CreateWindow()
             End If
@@ -2001,9 +2004,9 @@ Public Class FormMain
                     FrameSelectOptionDetail.Load_(ADOQueryMotor)
                 End If
 
-                ' A search runs only for a project without a file while LoadingStatus is still
-                ' set. Clearing the flag first makes it run once.
-                If FConfigFileName.Length = 0 And FFrameChoiceMotor.LoadingStatus Then
+                ' A search runs once while LoadingStatus is still set from Initialize (also when the
+                ' project was saved before this tab was first shown). Clearing the flag first makes it run.
+                If FFrameChoiceMotor.LoadingStatus Then
                     FFrameChoiceMotor.LoadingStatus = False
                     FFrameChoiceMotor.SearchMotor()
                 End If
@@ -2093,7 +2096,12 @@ Public Class FormMain
                 FileName = System.IO.Path.Combine(Application.StartupPath, FileName)
             End If
 
-            Process.Start(FileName)
+            Try
+                Process.Start(FileName)
+            Catch ex As System.ComponentModel.Win32Exception When Environment.OSVersion.Platform = PlatformID.Unix
+                ' Mono runs no desktop handler for a document or URL itself: hand it to xdg-open.
+                Process.Start("xdg-open", """" & FileName & """")
+            End Try
 
         End With
 
