@@ -15,9 +15,10 @@ Imports Elvira.XML_CONST
 Partial Public Class FrameSelectOptionSeries
     Inherits System.Windows.Forms.UserControl
 
-    Private Sub ComboBoxMotorFunctionChange(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBoxMotorFunction.TextChanged
-        ' This relies on combo item order matching FMotorFunctionList order, and likewise for
-        ' series further down.
+    Private Sub ComboBoxMotorFunctionChange(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBoxMotorFunction.SelectedIndexChanged
+        ' SelectedIndexChanged, as Mono raises no TextChanged for a drop-down list. This relies
+        ' on combo item order matching FMotorFunctionList order, and likewise for series further
+        ' down.
         Dim MotorFunction As TMotorFunction = DirectCast(FMotorFunctionList(ComboBoxMotorFunction.SelectedIndex), TMotorFunction)
         Dim TempSeries As TMotorSeries
         Dim iCount As Integer
