@@ -188,7 +188,7 @@ Public Class FrameChoiceFactor
         With Me.FChoicedFactorPanel.Grid
             Factor = .CopiedFactor
 
-            If .IsAttachable(Factor) Then
+            If Not IsNothing(Factor) AndAlso .IsAttachable(Factor) Then
                 ' Each paste inserts a new clone, so CopiedFactor itself never enters the grid and
                 ' can be pasted again.
                 Factor = Factor.Clone

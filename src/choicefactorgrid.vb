@@ -970,7 +970,9 @@ Public Class ChoiceFactorGrid
         Public Sub CopyFactor()
             Dim F As TFactor
 
-            F = SelectedFactor.Clone
+            ' With the motor selected there is no element to clone; the copy is then cleared.
+            F = SelectedFactor
+            If Not IsNothing(F) Then F = F.Clone
             If Not IsNothing(F) Then
                 FCopiedFactor = Nothing
             End If
