@@ -2108,12 +2108,7 @@ Public Class FormMain
                 FileName = System.IO.Path.Combine(Application.StartupPath, FileName)
             End If
 
-            Try
-                Process.Start(FileName)
-            Catch ex As System.ComponentModel.Win32Exception When Environment.OSVersion.Platform = PlatformID.Unix
-                ' Mono runs no desktop handler for a document or URL itself: hand it to xdg-open.
-                Process.Start("xdg-open", """" & FileName & """")
-            End Try
+            Utility.TUtility.ShellExecute(FileName)
 
         End With
 

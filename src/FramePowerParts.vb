@@ -248,12 +248,7 @@ Public Class FramePowerParts
             'Japanese language does not have a language code'
             Dim strURL As String = _ModifyURLToSelectedLanguage(FQuery.DataTable.Rows(0).Item(0).ToString)
             ' Opens the URL with the system's default handler, normally the browser.
-            Try
-                Process.Start(strURL)
-            Catch ex As System.ComponentModel.Win32Exception When Environment.OSVersion.Platform = PlatformID.Unix
-                ' Mono runs no desktop handler for a URL itself: hand it to xdg-open.
-                Process.Start("xdg-open", """" & strURL & """")
-            End Try
+            Utility.TUtility.ShellExecute(strURL)
 
         Catch ex As Exception
             MessageBox.Show(ex.Message, "UntFramePowerParts.vb: ButtonGoToPcom_Click")
@@ -274,11 +269,7 @@ Public Class FramePowerParts
         'Japanese language does not have a language code'
         Dim strURL As String = _ModifyURLToSelectedLanguage(FAmpURL)
 
-        Try
-            Process.Start(strURL)
-        Catch ex As System.ComponentModel.Win32Exception When Environment.OSVersion.Platform = PlatformID.Unix
-            Process.Start("xdg-open", """" & strURL & """")
-        End Try
+        Utility.TUtility.ShellExecute(strURL)
         'pcom add end amp
     End Sub
     ''' <summary>

@@ -111,11 +111,9 @@ Public Class _ReportSelectOptionForm
     End Sub
 End Class
 
-''' <summary>Summary: one row per element; elements 1, 3, 5… go to DataTable1, 2, 4, 6… to DataTable2.</summary>
-Public Class TSummuryDataTable
+''' <summary>The input values both the summary and the block pattern list per element.</summary>
+Public Class TInputDataTable
     Inherits TReportDataTable
-    Public ReadOnly Property RecNoColumn As DataColumn = Columns.Add("RecNo")
-    Public ReadOnly Property LRImageFactorImageColumn As DataColumn = Columns.Add("LRImageFactorImage")
     Public ReadOnly Property LRItemInputDataValue1Column As DataColumn = Columns.Add("LRItemInputDataValue1")
     Public ReadOnly Property LRItemInputDataValue2Column As DataColumn = Columns.Add("LRItemInputDataValue2")
     Public ReadOnly Property LRItemInputDataValue3Column As DataColumn = Columns.Add("LRItemInputDataValue3")
@@ -145,6 +143,13 @@ Public Class TSummuryDataTable
     Public ReadOnly Property LRItemInputDataValue15Column As DataColumn = Columns.Add("LRItemInputDataValue15")
     Public ReadOnly Property LRItemInputDataTitle16Column As DataColumn = Columns.Add("LRItemInputDataTitle16")
     Public ReadOnly Property LRItemInputDataValue16Column As DataColumn = Columns.Add("LRItemInputDataValue16")
+End Class
+
+''' <summary>Summary: one row per element; elements 1, 3, 5… go to DataTable1, 2, 4, 6… to DataTable2.</summary>
+Public Class TSummuryDataTable
+    Inherits TInputDataTable
+    Public ReadOnly Property RecNoColumn As DataColumn = Columns.Add("RecNo")
+    Public ReadOnly Property LRImageFactorImageColumn As DataColumn = Columns.Add("LRImageFactorImage")
 End Class
 
 ''' <summary>Straight drive pattern and regeneration: row number and eight values.</summary>
@@ -184,43 +189,14 @@ End Class
 
 ''' <summary>Block pattern: one row per element.</summary>
 Public Class TBlockDataTable1
-    Inherits TReportDataTable
+    Inherits TInputDataTable
     Public ReadOnly Property LRItemFactorTitleColumn As DataColumn = Columns.Add("LRItemFactorTitle")
     Public ReadOnly Property LRImageFactorImageColumn As DataColumn = Columns.Add("LRImageFactorImage")
     Public ReadOnly Property LRItemInputDataTitleColumn As DataColumn = Columns.Add("LRItemInputDataTitle")
     Public ReadOnly Property LRItemInputDataValueColumn As DataColumn = Columns.Add("LRItemInputDataValue")
     Public ReadOnly Property LRItemInputDataTitle1Column As DataColumn = Columns.Add("LRItemInputDataTitle1")
-    Public ReadOnly Property LRItemInputDataValue1Column As DataColumn = Columns.Add("LRItemInputDataValue1")
     Public ReadOnly Property LRItemInputDataTitle2Column As DataColumn = Columns.Add("LRItemInputDataTitle2")
-    Public ReadOnly Property LRItemInputDataValue2Column As DataColumn = Columns.Add("LRItemInputDataValue2")
     Public ReadOnly Property LRItemInputDataTitle3Column As DataColumn = Columns.Add("LRItemInputDataTitle3")
-    Public ReadOnly Property LRItemInputDataValue3Column As DataColumn = Columns.Add("LRItemInputDataValue3")
-    Public ReadOnly Property LRItemInputDataTitle4Column As DataColumn = Columns.Add("LRItemInputDataTitle4")
-    Public ReadOnly Property LRItemInputDataValue4Column As DataColumn = Columns.Add("LRItemInputDataValue4")
-    Public ReadOnly Property LRItemInputDataTitle5Column As DataColumn = Columns.Add("LRItemInputDataTitle5")
-    Public ReadOnly Property LRItemInputDataValue5Column As DataColumn = Columns.Add("LRItemInputDataValue5")
-    Public ReadOnly Property LRItemInputDataTitle6Column As DataColumn = Columns.Add("LRItemInputDataTitle6")
-    Public ReadOnly Property LRItemInputDataValue6Column As DataColumn = Columns.Add("LRItemInputDataValue6")
-    Public ReadOnly Property LRItemInputDataTitle7Column As DataColumn = Columns.Add("LRItemInputDataTitle7")
-    Public ReadOnly Property LRItemInputDataValue7Column As DataColumn = Columns.Add("LRItemInputDataValue7")
-    Public ReadOnly Property LRItemInputDataTitle8Column As DataColumn = Columns.Add("LRItemInputDataTitle8")
-    Public ReadOnly Property LRItemInputDataValue8Column As DataColumn = Columns.Add("LRItemInputDataValue8")
-    Public ReadOnly Property LRItemInputDataTitle9Column As DataColumn = Columns.Add("LRItemInputDataTitle9")
-    Public ReadOnly Property LRItemInputDataValue9Column As DataColumn = Columns.Add("LRItemInputDataValue9")
-    Public ReadOnly Property LRItemInputDataTitle10Column As DataColumn = Columns.Add("LRItemInputDataTitle10")
-    Public ReadOnly Property LRItemInputDataValue10Column As DataColumn = Columns.Add("LRItemInputDataValue10")
-    Public ReadOnly Property LRItemInputDataTitle11Column As DataColumn = Columns.Add("LRItemInputDataTitle11")
-    Public ReadOnly Property LRItemInputDataValue11Column As DataColumn = Columns.Add("LRItemInputDataValue11")
-    Public ReadOnly Property LRItemInputDataTitle12Column As DataColumn = Columns.Add("LRItemInputDataTitle12")
-    Public ReadOnly Property LRItemInputDataValue12Column As DataColumn = Columns.Add("LRItemInputDataValue12")
-    Public ReadOnly Property LRItemInputDataTitle13Column As DataColumn = Columns.Add("LRItemInputDataTitle13")
-    Public ReadOnly Property LRItemInputDataValue13Column As DataColumn = Columns.Add("LRItemInputDataValue13")
-    Public ReadOnly Property LRItemInputDataTitle14Column As DataColumn = Columns.Add("LRItemInputDataTitle14")
-    Public ReadOnly Property LRItemInputDataValue14Column As DataColumn = Columns.Add("LRItemInputDataValue14")
-    Public ReadOnly Property LRItemInputDataTitle15Column As DataColumn = Columns.Add("LRItemInputDataTitle15")
-    Public ReadOnly Property LRItemInputDataValue15Column As DataColumn = Columns.Add("LRItemInputDataValue15")
-    Public ReadOnly Property LRItemInputDataTitle16Column As DataColumn = Columns.Add("LRItemInputDataTitle16")
-    Public ReadOnly Property LRItemInputDataValue16Column As DataColumn = Columns.Add("LRItemInputDataValue16")
     Public ReadOnly Property LRItemCarryDataTitleColumn As DataColumn = Columns.Add("LRItemCarryDataTitle")
     Public ReadOnly Property LRItemCarryDataTitle1Column As DataColumn = Columns.Add("LRItemCarryDataTitle1")
     Public ReadOnly Property LRItemCarryDataValue1Column As DataColumn = Columns.Add("LRItemCarryDataValue1")

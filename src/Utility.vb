@@ -41,6 +41,16 @@ Public Class Utility
   End Function
 
   Public Class TUtility
+    ''' <summary>
+    ''' Hands a file or URL to the desktop's handler. Mono runs none itself, so there it goes to xdg-open.
+    ''' </summary>
+    Shared Sub ShellExecute(Target As String)
+      Try
+        Process.Start(Target)
+      Catch ex As System.ComponentModel.Win32Exception When Environment.OSVersion.Platform = PlatformID.Unix
+        Process.Start("xdg-open", """" & Target & """")
+      End Try
+    End Sub
     Shared Function ChangeReturn(S As String) As String
       Dim _S As String = ""
       _S = S
@@ -839,7 +849,6 @@ L0:
     ''' Runs once, before the first instance is made; Language is set only here, not on each Reset.
     ''' </summary>
     Shared Sub New()
-      Dim Clsid As New Guid("0E59F1D5-1FBE-11D0-8FF2-00A0D10038BC")
       FScriptControl = CreateObject("MSScriptControl.ScriptControl")
       FScriptControl.Language = "VBScript"
     End Sub
