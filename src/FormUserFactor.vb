@@ -567,7 +567,7 @@ Public Class FormUserFactor
     ''' <summary>
     ''' Checks run in a fixed order and the first failure shows its message and returns False.
     ''' Directories, then the three images, then names already in t_machine_element, then characters
-    ''' invalid in a file name; an empty name makes no file name and fails that last check too.
+    ''' invalid in a file name. An empty name has no invalid characters and passes the last check.
     ''' </summary>
     Private Function CheckName(FactorName As String, FileName As String) As Boolean
         Dim Checked     As Boolean  = False
@@ -628,7 +628,7 @@ Public Class FormUserFactor
         '-------------------------------------------------------------------------------------------
         'ファイル名が使用できない文字が含まれている場合終了
         Dim InvalidPathChars    As Char() = IO.Path.GetInvalidFileNameChars
-        If FactorName.Length > 0 AndAlso FactorName.IndexOfAny(InvalidPathChars) < 0 Then
+        If FactorName.IndexOfAny(InvalidPathChars) < 0 Then
             Checked = True
         Else
             TrMessageDlg.MessageDlgEx(FUserFactorNameCheck, MessageBoxIcon.Question, MessageBoxButtons.OK, 0)

@@ -12,6 +12,11 @@ Partial Public Class FrameSelectOptionDetail
 
 
 #Region "メンバー"
+    ''' <summary>
+    ''' Used as the message for SendMessage. A wParam of Win32False stops the window repainting and
+    ''' Win32True lets it repaint again. After repainting is turned back on, the window must still
+    ''' be invalidated before it shows the changes.
+    ''' </summary>
     Public Const WM_SETREDRAW As Int32 = &HB
 
 #End Region

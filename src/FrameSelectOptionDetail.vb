@@ -67,19 +67,8 @@ Partial Public Class FrameSelectOptionDetail
     Const MAX_PANEL_LIST As Integer = 6
 
 #Region " 定数 "
-    ''' <summary>
-    ''' Used as the message for SendMessage. A wParam of Win32False stops the window repainting and
-    ''' Win32True lets it repaint again. After repainting is turned back on, the window must still
-    ''' be invalidated before it shows the changes.
-    ''' </summary>
     Public Const Win32False As Integer = 0 'FALSE =0;
     Public Const Win32True As Integer = 1 ' TRUE = 1;
-#End Region
-
-#Region "Win32API"
-    '--------------------------------------------------------
-    ' Win32API関数定義
-    '--------------------------------------------------------
 #End Region
 
 #Region "Public変数定義"

@@ -5,7 +5,7 @@ Imports System.Management
 Imports System.Xml
 Imports Elvira.FrameSelectOptionSeries
 Imports Elvira.Utility
-Imports Elvira.XML_CONST
+Imports Elvira.PublicStore.XML_CONST
 
 Partial Public Class FrameSelectOptionSeries
     Inherits System.Windows.Forms.UserControl

@@ -14,6 +14,9 @@ Partial Public Class TFormCommitMotorPrintMenu
         If TUserLanguage.UserLanguageType = TUserLanguage.TUserLanguageType.ultEnglish Then
             ComboBoxSelectPaperSize.Visible = True
             LabelSelectPaperSize.Visible = True
+            ' In GetPageSize's order: index 0 is A4, 1 is Letter.
+            ComboBoxSelectPaperSize.Items.AddRange({"A4", "Letter"})
+            ComboBoxSelectPaperSize.SelectedIndex = 0
             _FElementName = "Element"
         ElseIf TUserLanguage.UserLanguageType = TUserLanguage.TUserLanguageType.ultJapanese Then
             ComboBoxSelectPaperSize.Visible = False

@@ -205,18 +205,6 @@ Public Class Utility
 
     Const LOGPIXELSX As Integer = 88
     Const LOGPIXELSY As Integer = 90
-    Private Declare Function GetDesktopWindow Lib "user32" (
-    ) As Integer
-
-    Private Declare Function GetDC Lib "user32" (
-    ByVal hWnd As Integer) As Integer
-
-    Private Declare Function GetDeviceCaps Lib "gdi32" (
-    ByVal hdc As Integer, ByVal nIndex As Integer) As Integer
-
-    Private Declare Function ReleaseDC Lib "user32" (
-    ByVal hWnd As Integer, ByVal hdc As Integer) As Integer
-
     Private Shared Function GetFontSize() As Integer
       Dim DefaultFontSize As Integer = 9
       ' A desktop above 100 DPI, such as 120 at 125% scaling, gets 8 pt instead of 9; when Are2

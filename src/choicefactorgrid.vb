@@ -7,7 +7,7 @@ Imports Elvira.Block
 Imports Elvira.InputData
 Imports Elvira.Utility
 Imports Elvira.UnitErrorMessage
-Imports Elvira.XML_CONST
+Imports Elvira.Unit_Const
 Imports Elvira.Measure
 
 Imports System.Drawing

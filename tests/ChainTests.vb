@@ -12,7 +12,6 @@ Imports Elvira.UnitErrorMessage
 <Collection("Program")>
 Public Class ChainTests
     Private ReadOnly P As ProgramFixture
-    Private Const Flags As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance
 
     Public Sub New(P As ProgramFixture)
         Me.P = P
@@ -20,7 +19,7 @@ Public Class ChainTests
 
     Private ReadOnly Property Frame As FrameChoiceFactor
         Get
-            Return CType(GetType(FormMain).GetField("FrameChoiceFactor", Flags).GetValue(P.Main), FrameChoiceFactor)
+            Return CType(Member(P.Main, "FrameChoiceFactor"), FrameChoiceFactor)
         End Get
     End Property
 
@@ -29,15 +28,6 @@ Public Class ChainTests
             Return Frame.FChoicedFactorPanel.Grid
         End Get
     End Property
-
-    ''' <summary>Calls a handler of Target's class or of one of its base classes, private ones included.</summary>
-    Private Shared Function Run(Target As Object, Name As String, ParamArray Args() As Object) As Object
-        Dim T As Type = Target.GetType
-        While T.GetMethod(Name, Flags Or BindingFlags.DeclaredOnly) Is Nothing
-            T = T.BaseType
-        End While
-        Return T.GetMethod(Name, Flags Or BindingFlags.DeclaredOnly).Invoke(Target, Args)
-    End Function
 
     Private Shared Function Factor(Index As Integer) As Block.TFactor
         Return TCalcCarryValue.Get_.GetFactor(Index)
@@ -80,8 +70,9 @@ Public Class ChainTests
         Frame.TabControlBlock.SelectedIndex = 0
     End Sub
 
-    Private Function Drop(Source As Object) As DragEventArgs
-        Return New DragEventArgs(New DataObject(Source), 0, 0, 0, DragDropEffects.All, DragDropEffects.All)
+    Private Shared Function Center(Grid As DataGridView, Col As Integer, Row As Integer) As Drawing.Point
+        Dim R As Drawing.Rectangle = Grid.GetCellDisplayRectangle(Col, Row, False)
+        Return New Drawing.Point(R.X + R.Width \ 2, R.Y + R.Height \ 2)
     End Function
 
     <Fact>
@@ -91,20 +82,20 @@ Public Class ChainTests
             Add(0, 0)
             Add(0, 1)
             Add(1, 0)
-            Add(2, 0)
+            ' Drag the table from its block list onto the ball screw: it is attached after it.
+            Dim Tables = BlockGrid(2, 0)
+            Drag(Tables, Center(Tables, 0, 0), Chain, Center(Chain, 3, 0))
             Assert.Equal("Coupling,Gear reducer,Ball screw,Table", Names())
 
-            ' Drag the gear reducer onto the motor: the drag keeps the element, the hovered cell is current.
-            GetType(FrameChoiceFactor).GetField("FIsDraggingFactor", Flags).SetValue(Frame, Factor(2))
-            Chain.CurrentCell = Chain(0, 0)
-            GetType(FormMain).GetField("FChangeAdjudicationData", Flags).SetValue(P.Main, False)
-            Run(Frame, "ChoicedGridOnDragDrop", Chain, Drop(Chain))
+            ' Drag the gear reducer onto the motor: it moves there, and the judgement is stale.
+            SetMember(P.Main, "FChangeAdjudicationData", False)
+            Drag(Chain, Center(Chain, 2, 0), Chain, Center(Chain, 0, 0))
             Assert.Equal("Gear reducer,Coupling,Ball screw,Table", Names())
-            Assert.True(CBool(GetType(FormMain).GetField("FChangeAdjudicationData", Flags).GetValue(P.Main)))
+            Assert.True(CBool(Member(P.Main, "FChangeAdjudicationData")))
 
             ' Drag the coupling out of the chain onto a block list.
-            GetType(FrameChoiceFactor).GetField("FIsDraggingFactor", Flags).SetValue(Frame, Factor(2))
-            Run(Frame, "BlockGridOnDragDrop", BlockGrid(0, 0), Drop(Chain))
+            Dim Couplings = BlockGrid(0, 0)
+            Drag(Chain, Center(Chain, 2, 0), Couplings, Center(Couplings, 0, 0))
             Assert.Equal("Gear reducer,Ball screw,Table", Names())
 
             ' Copy and paste the table: the property grid shows the element that went into the chain.
@@ -179,7 +170,7 @@ Public Class ChainTests
             ' Show the mass in t: the shown value converts, the calculation value stays.
             Grid.CurrentCell = Grid(2, 2)
             Run(Grid, "ShowMeasureComboBox", 2, 2)
-            Dim Box = CType(GetType(TPopertyGrid).GetField("FComboBox", Flags).GetValue(Grid), ComboBox)
+            Dim Box = CType(Member(Grid, "FComboBox"), ComboBox)
             Box.SelectedIndex = Box.FindStringExact("t")
             Run(Grid, "ComboBoxOnChange")
             Grid.Focus()
@@ -212,7 +203,7 @@ Public Class ChainTests
     End Property
 
     Private Function PatternGrid(Name As String) As InputPatternGrid.TInputPatternGrid
-        Return CType(GetType(FrameInputPattern).GetField(Name, Flags).GetValue(Pattern), InputPatternGrid.TInputPatternGrid)
+        Return CType(Member(Pattern, Name), InputPatternGrid.TInputPatternGrid)
     End Function
 
     Private Sub Edit(Grid As InputPatternSpeedGrid.TInputPatternSpeedGrid, Row As Integer, Interval As String, Speed As String)
@@ -287,7 +278,7 @@ Public Class ChainTests
             Assert.Equal(0.0, Speed.GridData.GetCellData(3, 1).RealValue, 6)
 
             ' The unit box is shared: a unit picked in the position grid leaves the speed grid alone.
-            Dim Box = CType(GetType(FrameInputPattern).GetField("ComboBoxGrid", Flags).GetValue(Pattern), ComboBox)
+            Dim Box = CType(Member(Pattern, "ComboBoxGrid"), ComboBox)
             Speed.CurrentCell = Speed(4, 1)
             Run(Speed, "ShowSelectMeasureComboBox")
             Pattern.ComboBoxPattern.SelectedIndex = 1

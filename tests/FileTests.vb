@@ -14,7 +14,6 @@ Public Class FileTests
     Implements IDisposable
     Private ReadOnly P As ProgramFixture
     Private ReadOnly Temp As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "elvira-file-" & Guid.NewGuid().ToString("N"))).FullName & "/"
-    Private Const Flags As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance
 
     Public Sub New(P As ProgramFixture)
         Me.P = P
@@ -24,16 +23,6 @@ Public Class FileTests
         Run(P.Main, "ActionMenuFileCreateExecute", Nothing, EventArgs.Empty)
         Directory.Delete(Temp, True)
     End Sub
-
-    ''' <summary>A field, or the property VB makes of a WithEvents field.</summary>
-    Private Shared Function Member(O As Object, Name As String) As Object
-        Dim F = O.GetType().GetField(Name, Flags)
-        Return If(F IsNot Nothing, F.GetValue(O), O.GetType().GetProperty(Name, Flags).GetValue(O))
-    End Function
-
-    Private Shared Function Run(O As Object, Name As String, ParamArray Args() As Object) As Object
-        Return O.GetType().GetMethod(Name, Flags).Invoke(O, Args)
-    End Function
 
     Private Function Query() As TADOQuery
         Return P.Main.ADOQueryMotor
@@ -87,7 +76,7 @@ Public Class FileTests
         P.Main.MotorPrintEditHeader = "Plant 7"
         Dim Pattern = PatternValues()
         Dim FileName = Temp & "project.pmb"
-        P.Main.GetType().GetField("FConfigFileName", Flags).SetValue(P.Main, FileName)
+        SetMember(P.Main, "FConfigFileName", FileName)
         Run(P.Main, "ActionMenuFileSaveExecute", Nothing, EventArgs.Empty)
 
         Run(P.Main, "ActionMenuFileCreateExecute", Nothing, EventArgs.Empty)
@@ -196,8 +185,8 @@ Public Class FileTests
         End Try
     End Sub
 
-    ''' <summary>Help > Help, Catalog and Manual hand the file named in s_message, beside the program, to the
-    ''' desktop (here a recording xdg-open first on PATH).</summary>
+    ''' <summary>Help > Help, Catalog and Manual hand each its own page named in s_message, beside the program, to
+    ''' the desktop (here a recording xdg-open first on PATH).</summary>
     <Fact>
     Public Sub HelpEntriesHandTheirFileToTheDesktop()
         Dim Script = Temp & "xdg-open", Opened = Temp & "opened"
@@ -213,9 +202,9 @@ Public Class FileTests
             While Not (File.Exists(Opened) AndAlso File.ReadAllLines(Opened).Length = 3) AndAlso Waited.ElapsedMilliseconds < 10000
                 Threading.Thread.Sleep(50)
             End While
-            Dim Help = Path.Combine(Application.StartupPath, "help/help.html")
-            Assert.Equal({Help, Help, Help}, File.ReadAllLines(Opened))
-            Assert.True(File.Exists(Help))
+            Dim Pages = {"help", "catalog", "manual"}.Select(Function(N) Path.Combine(Application.StartupPath, "help/" & N & ".html")).ToArray
+            Assert.Equal(Pages, File.ReadAllLines(Opened))
+            Assert.All(Pages, Sub(Page) Assert.True(File.Exists(Page)))
         Finally
             Environment.SetEnvironmentVariable("PATH", PathBefore)
         End Try
@@ -231,10 +220,41 @@ Public Class FileTests
             Assert.True(P.Main.TFormDebug.Visible)
             Assert.Contains("=======================", Memo.Text)
             If Pass = 2 Then
-                GetType(UnitFormDebug).GetMethod("Button1_Click", Flags).Invoke(P.Main.TFormDebug, {Nothing, EventArgs.Empty})
+                Run(P.Main.TFormDebug, "Button1_Click", Nothing, EventArgs.Empty)
                 Assert.Equal("", Memo.Text)
             End If
             P.Main.TFormDebug.Close()
         Next
+    End Sub
+
+    ''' <summary>Options > Folders: the dialog's OK keeps the three folders in the settings, and the project dialogs
+    ''' then open in the new project folder.</summary>
+    <Fact>
+    Public Sub FoldersChosenInTheDialogAreKeptAndUsed()
+        Dim Ini = Utility.TConfigFile.GetConfigFile(Utility.TConfigFile.TSaveDirType.sdRoot)
+        Dim IniName = CStr(Member(Ini.Get_(), "_FileName"))
+        Dim Saved = If(File.Exists(IniName), File.ReadAllBytes(IniName), Nothing), Before = P.Main.GetDirectoryConfig()
+        Dim Dirs = {"projects", "elements", "images"}.Select(Function(D) Directory.CreateDirectory(Temp & D).FullName).ToArray
+        Try
+            Answering(Sub() Run(P.Main, "ChangeDirectoryToolStripMenuItem_Click", Nothing, EventArgs.Empty),
+                      Function(F)
+                          Dim Dialog = TryCast(F, TFormChangeDirectory)
+                          If Dialog Is Nothing Then Return False
+                          Dialog.TextBoxDirSaveFile.Text = Dirs(0)
+                          Dialog.TextBoxDirUserFactorFile.Text = Dirs(1)
+                          Dialog.TextBoxDirUserFactorImage.Text = Dirs(2)
+                          Dialog.ButtonOK.PerformClick()
+                          Return True
+                      End Function)
+            Dim Kept = Utility.TDirectoryConfig.Load(Ini, "")
+            Assert.Equal(Dirs.Select(Function(D) D & "/"), {Kept.SaveFile, Kept.UserFactorFile, Kept.UserFactorImage})
+            Assert.Equal(Dirs(0) & "/", CType(Member(P.Main, "SaveDialogXml"), SaveFileDialog).InitialDirectory)
+            Assert.Equal(Dirs(1) & "/", P.Main.GetDirectoryConfig().UserFactorFile)
+        Finally
+            If Saved Is Nothing Then File.Delete(IniName) Else File.WriteAllBytes(IniName, Saved)
+            P.Main.SetDirectoryConfig(Before)
+            P.Main.ChangeDirValue()
+            P.Main.LoadUserFactor()
+        End Try
     End Sub
 End Class

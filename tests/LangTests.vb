@@ -79,7 +79,7 @@ Public Class LangTests
     ''' tab (in English they show pictures); an unselected tab, as narrow as the tab strip, must show it too.</summary>
     <Fact>
     Public Sub ElementTabsDrawTheBlockNameAlongTheTab()
-        Dim Factors = CType(GetType(FormMain).GetField("FrameChoiceFactor", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(P.Main), FrameChoiceFactor)
+        Dim Factors = CType(Member(P.Main, "FrameChoiceFactor"), FrameChoiceFactor)
         Dim Tabs = Factors.TabControlBlock, Page = Tabs.TabPages(1), SavedText = Page.Text, Saved = Lang.UserLanguageType
         Dim Picture As New Bitmap(16, 90)
         Dim G = Graphics.FromImage(Picture)
@@ -87,7 +87,7 @@ Public Class LangTests
         Page.Text = "Rotary load"
         Lang.UserLanguageType = Lang.TUserLanguageType.ultJapanese
         Try
-            GetType(FrameChoiceFactor).GetMethod("TabControlBlock_DrawItem", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Factors, {Tabs, New DrawItemEventArgs(G, Tabs.Font, New Rectangle(0, 0, 16, 90), 1, DrawItemState.None)})
+            Run(Factors, "TabControlBlock_DrawItem", Tabs, New DrawItemEventArgs(G, Tabs.Font, New Rectangle(0, 0, 16, 90), 1, DrawItemState.None))
         Finally
             Lang.UserLanguageType = Saved
             Page.Text = SavedText

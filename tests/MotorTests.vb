@@ -15,29 +15,20 @@ Public Class MotorTests
     Implements IDisposable
     Private ReadOnly P As ProgramFixture
     Private ReadOnly Frame As TFrameChoiceMotor
-    Private Const Flags As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance
 
     Public Sub New(P As ProgramFixture)
         Me.P = P
-        Frame = CType(Field(P.Main, "FFrameChoiceMotor"), TFrameChoiceMotor)
+        Frame = CType(Member(P.Main, "FFrameChoiceMotor"), TFrameChoiceMotor)
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
         Run(P.Main, "ActionMenuFileCreateExecute", Nothing, EventArgs.Empty)
     End Sub
 
-    Private Shared Function Field(O As Object, Name As String) As Object
-        Return O.GetType().GetField(Name, Flags).GetValue(O)
-    End Function
-
-    Private Shared Sub Run(O As Object, Name As String, ParamArray Args() As Object)
-        O.GetType().GetMethod(Name, Flags).Invoke(O, Args)
-    End Sub
-
     ''' <summary>Double-clicks (BtnAddFactorClick) the first element of each block tab given, sets the table mass,
     ''' types the pattern into the speed grid and opens the motor tab.</summary>
     Private Sub EnterChainAndPattern(Optional Mass As Double = 10)
-        Dim Factors As FrameChoiceFactor = CType(Field(P.Main, "FrameChoiceFactor"), FrameChoiceFactor)
+        Dim Factors As FrameChoiceFactor = CType(Member(P.Main, "FrameChoiceFactor"), FrameChoiceFactor)
         For Each BlockTab As Integer In {1, 2}   ' Rot.>Lin.: ball screw, Linear: table
             Factors.TabControlBlock.SelectedIndex = BlockTab
             Factors.GetBlockPanel.Grid.CurrentCell = Factors.GetBlockPanel.Grid(0, 0)
@@ -64,11 +55,11 @@ Public Class MotorTests
     End Sub
 
     Private Function Listed() As TMotorList
-        Return CType(Field(Frame, "FMotorList"), TMotorList)
+        Return CType(Member(Frame, "FMotorList"), TMotorList)
     End Function
 
     Private Function Shown() As List(Of String)
-        Return CType(Field(Field(Frame, "FMotorGrid"), "FMotorList"), TMotorList).ConvertAll(Function(M) M.Model)
+        Return CType(Member(Member(Frame, "FMotorGrid"), "FMotorList"), TMotorList).ConvertAll(Function(M) M.Model)
     End Function
 
     Private Function Motor(Model As String) As TMotor
@@ -87,7 +78,7 @@ Public Class MotorTests
     Public Sub MotorsAreListedAfterASaveBeforeTheTabIsShown_AndSeriesAndCombosNarrowThem()
         Dim FileName As String = IO.Path.Combine(IO.Path.GetTempPath(), "elvira-motor-tests.pmb")
         Frame.LoadingStatus = True   ' as left by Initialize until the tab is first shown
-        P.Main.GetType().GetField("FConfigFileName", Flags).SetValue(P.Main, FileName)
+        SetMember(P.Main, "FConfigFileName", FileName)
         Run(P.Main, "ActionMenuFileSaveExecute", Nothing, EventArgs.Empty)
         IO.File.Delete(FileName)
         EnterChainAndPattern()
@@ -200,13 +191,13 @@ Public Class MotorTests
         ' Custom: the dialog below its ShowDialog, as BtnAdjudicationCustom_Click drives it
         Dim Dialog As New FormDisplayCondition.TFormDisplayCondition
         Dialog.Initialize(Frame.Query)
-        Dialog.DisplayCondition = CType(Field(Frame, "FCustomDisplayCondition"), TDisplayCondition)
-        Dim Grid As DataGridView = CType(Field(Dialog, "FGridDisplayCondition"), DataGridView)
+        Dialog.DisplayCondition = CType(Member(Frame, "FCustomDisplayCondition"), TDisplayCondition)
+        Dim Grid As DataGridView = CType(Member(Dialog, "FGridDisplayCondition"), DataGridView)
         Assert.Equal("Inertia ratio [times]", Grid(0, 5).Value)
         Grid(1, 2).Value = "50"    ' effective torque %
         Grid(1, 5).Value = "25"    ' inertia ratio
         Dialog.BtnOkClick(Nothing)
-        Dialog.DisplayCondition.CopyValues(CType(Field(Frame, "FDisplayCondition"), TDisplayCondition))
+        Dialog.DisplayCondition.CopyValues(CType(Member(Frame, "FDisplayCondition"), TDisplayCondition))
         Dialog.Dispose()
         Frame.BtnAdjudicationClick(Nothing)
         Assert.Equal({"LX1A05NS", "LX1A10NS"}, Shown())   ' 48.57 % and 25.41 % effective, 20.2 and 9.9 times
@@ -245,10 +236,10 @@ Public Class MotorTests
         Dim Detail As New FormMotorDetail.TFormMotorDetail
         Detail.Initialize(Frame.Query, M, 0.01, "Straight", "-", "10")
         Detail.SetFrame(P.Main)
-        Assert.Equal("LX1A10NS", CType(Field(Detail, "GridMotorBase"), DataGridView)(1, 1).Value)
-        Dim Calc As DataGridView = CType(Field(Detail, "GridMotorCalc"), DataGridView)
+        Assert.Equal("LX1A10NS", CType(Member(Detail, "GridMotorBase"), DataGridView)(1, 1).Value)
+        Dim Calc As DataGridView = CType(Member(Detail, "GridMotorCalc"), DataGridView)
         Assert.Equal({8, "Regeneration", "OK"}, {Calc.Rows.Count, Calc(0, 7).Value, Calc(9, 1).Value})
-        Assert.Equal("±0.0100 mm (positioning range ±10 pulse)", CType(Field(Detail, "GridMotorOpt"), DataGridView)(1, 1).Value)
+        Assert.Equal("±0.0100 mm (positioning range ±10 pulse)", CType(Member(Detail, "GridMotorOpt"), DataGridView)(1, 1).Value)
         Assert.True(Detail.ChartSpeed.Series(0).Points.Count > 1 AndAlso Detail.ChartTorque.Series(0).Points.Count > 1)
         Run(Detail, "BtnCommit_Click", Nothing, EventArgs.Empty)
         Assert.Equal("LX1A10NS", P.Main.CommitMotor.Model)

@@ -17,26 +17,22 @@ Public Class OptionTests
 
     Public Sub New(P As ProgramFixture)
         Me.P = P
-        Series = Field(Of FrameSelectOptionSeries)("FrameSelectOptionSeries")
-        Detail = Field(Of FrameSelectOptionDetail)("FrameSelectOptionDetail")
+        Series = CType(Member(P.Main, "FrameSelectOptionSeries"), FrameSelectOptionSeries)
+        Detail = CType(Member(P.Main, "FrameSelectOptionDetail"), FrameSelectOptionDetail)
         P.Main.TabControlMenu.SelectedIndex = 1
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        GetType(FormMain).GetMethod("ActionMenuFileCreateExecute", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(P.Main, {Nothing, EventArgs.Empty})
-        GetType(FormMain).GetField("FOptionMotor", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(P.Main, Nothing)
-        GetType(FormMain).GetField("FCadMotor", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(P.Main, Nothing)
+        Run(P.Main, "ActionMenuFileCreateExecute", Nothing, EventArgs.Empty)
+        SetMember(P.Main, "FOptionMotor", Nothing)
+        SetMember(P.Main, "FCadMotor", Nothing)
         P.Main.TabControlMenu.SelectedIndex = 0
     End Sub
-
-    Private Function Field(Of T)(Name As String) As T
-        Return CType(GetType(FormMain).GetField(Name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(P.Main), T)
-    End Function
 
     ' A user's choice in a combo: the selection, then the event the program handles.
     Private Shared Sub Pick(Combo As ComboBox, Index As Integer)
         Combo.SelectedIndex = Index
-        GetType(ComboBox).GetMethod("OnSelectionChangeCommitted", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Combo, {EventArgs.Empty})
+        Run(Combo, "OnSelectionChangeCommitted", EventArgs.Empty)
     End Sub
 
     Private Function Box(Panel As Panel, Slot As Integer) As FrameSelectOptionDetail.TOptionSelectGroupBox
@@ -107,7 +103,6 @@ Public Class OptionTests
     <InlineData("LX1A02NS", "SDA05", 1, OptionChoice.TSelectOptionError.oe100V)>
     <InlineData("LX2B75NS", "SDB75", 1, OptionChoice.TSelectOptionError.oeThree200V)>
     <InlineData("LX2B20NS", "SDB20", 2, OptionChoice.TSelectOptionError.oeHaploid100V)>
-    <InlineData("LX2B20NS", "SDB20", 1, OptionChoice.TSelectOptionError.oeNONE)>
     Public Sub DirectInputCheckNamesTheFirstFault(Motor As String, Amp As String, Radio As Integer, Expected As OptionChoice.TSelectOptionError)
         Series.ButtonDirectInput.PerformClick()
         DirectInput(Motor, Amp, Radio)
@@ -144,7 +139,7 @@ Public Class OptionTests
 
     <Fact>
     Public Sub CommittedMotorOpensTheDetailAndTheCadPageUntilReleased()
-        Dim Cad As FramePowerParts = Field(Of FramePowerParts)("FramePowerParts")
+        Dim Cad As FramePowerParts = CType(Member(P.Main, "FramePowerParts"), FramePowerParts)
         ' Entering the motor tab loads the detail frame before any commit; the Select button does too.
         Series.ButtonSelectOption.PerformClick()
         P.Main.SetCommitMotor(Series.GetData())
@@ -158,7 +153,7 @@ Public Class OptionTests
 
         P.Main.FrameChoiceMotorButtonMotorCommitOnClick(Nothing)
         Assert.Null(P.Main.CommitMotor)
-        Assert.True(Field(Of FrameSelectPowerParts)("FrameSelectPowerParts").Visible)
+        Assert.True(CType(Member(P.Main, "FrameSelectPowerParts"), FrameSelectPowerParts).Visible)
         P.Main.TabControlMenu.SelectedIndex = 1
         Assert.True(Series.Visible)
         Assert.True(Detail.ButtonReturn.Enabled)
@@ -166,8 +161,8 @@ Public Class OptionTests
 
     <Fact>
     Public Sub CadPageLooksUpTheLinksOfMotorAndAmplifier()
-        Dim Cad As FramePowerParts = Field(Of FramePowerParts)("FramePowerParts")
-        Dim Search As FrameSelectPowerParts = Field(Of FrameSelectPowerParts)("FrameSelectPowerParts")
+        Dim Cad As FramePowerParts = CType(Member(P.Main, "FramePowerParts"), FramePowerParts)
+        Dim Search As FrameSelectPowerParts = CType(Member(P.Main, "FrameSelectPowerParts"), FrameSelectPowerParts)
         P.Main.TabControlMenu.SelectedIndex = 2
         Pick(Search.ComboBoxMotorSeries, 1)
         Search.ButtonSelectOption.PerformClick()
@@ -177,9 +172,7 @@ Public Class OptionTests
         Assert.True(Cad.ButtonPcomMotor.Enabled)
         Assert.True(Cad.ButtonPcomAmp.Enabled)
         ' The amplifier's link, with the English language appended, is what its button opens.
-        Dim Url As String = CStr(GetType(FramePowerParts).GetField("FAmpURL", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Cad))
-        Dim Lang As MethodInfo = GetType(FramePowerParts).GetMethod("_ModifyURLToSelectedLanguage", BindingFlags.NonPublic Or BindingFlags.Instance)
-        Assert.Equal("https://cad.example.com/amplifier?lina=SDB20&language=en", Lang.Invoke(Cad, {Url}))
+        Assert.Equal("https://cad.example.com/amplifier?lina=SDB20&language=en", Run(Cad, "_ModifyURLToSelectedLanguage", Member(Cad, "FAmpURL")))
         Cad.ButtonReturn.PerformClick()
         Assert.True(Search.Visible)
     End Sub

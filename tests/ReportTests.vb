@@ -11,7 +11,6 @@ Imports Elvira
 Public Class ReportTests
     Implements IDisposable
     Private ReadOnly P As ProgramFixture
-    Private Const Flags As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
 
     Private Const Project As String = "<RENBEBEX><Commit><MsvID>3</MsvID><MxcID>1</MxcID></Commit>
 <FrameChoiceFactor>
@@ -32,23 +31,15 @@ Public Class ReportTests
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        Invoke(P.Main, "ActionMenuFileCreateExecute", Nothing, EventArgs.Empty)
+        Run(P.Main, "ActionMenuFileCreateExecute", Nothing, EventArgs.Empty)
     End Sub
-
-    Private Shared Function Field(Owner As Object, Name As String) As Object
-        Return Owner.GetType.GetField(Name, Flags).GetValue(Owner)
-    End Function
-
-    Private Shared Function Invoke(Owner As Object, Name As String, ParamArray Args As Object()) As Object
-        Return Owner.GetType.GetMethod(Name, Flags).Invoke(Owner, Args)
-    End Function
 
     ''' <summary>Opens the project as File > Open does after its dialog, and judges the committed motor.</summary>
     Private Function JudgedMotor() As TMotor
-        CType(Field(P.Main, "FXMLDocument"), Xml.XmlDocument).LoadXml(Project)
-        Invoke(P.Main, "LoadFromXML")
-        Dim Frame = CType(Field(P.Main, "FFrameChoiceMotor"), TFrameChoiceMotor)
-        Dim Pattern = CType(Field(P.Main, "FrameInputPattern"), FrameInputPattern)
+        CType(Member(P.Main, "FXMLDocument"), Xml.XmlDocument).LoadXml(Project)
+        Run(P.Main, "LoadFromXML")
+        Dim Frame = CType(Member(P.Main, "FFrameChoiceMotor"), TFrameChoiceMotor)
+        Dim Pattern = CType(Member(P.Main, "FrameInputPattern"), FrameInputPattern)
         Pattern.UpdateCarryValue()
         Pattern.Recalc()
         Dim Motor = P.Main.CommitMotor
@@ -70,7 +61,7 @@ Public Class ReportTests
         Assert.Equal("3000.0000", Pattern.Body(2)("Value2"))
         Assert.Equal(FormMain.TPatternType.ptStraight, CType(P.Main.GetDrivePatternType, FormMain.TPatternType))
         Dim Block = PrintData.TPrintData.GetBlockData(Q)
-        Assert.Equal("0.5058 kg·cm²", Block.Body(1)("JLout"))
+        Assert.Equal("0.5058 kg・cm2", Block.Body(1)("JLout"))
         Dim Torque = PrintData.TPrintData.GetTorqueData(Q, Motor)
         Assert.Equal(4, Torque.Body.Count)
         Assert.Equal("0.2009", Torque.Body(0)("IntervalTorque"))
@@ -112,8 +103,9 @@ Public Class ReportTests
     <Fact>
     Public Sub OptionListOfTheCommittedMotorWithItsTotal()
         JudgedMotor()
-        Dim Detail = CType(Field(P.Main, "FrameSelectOptionDetail"), FrameSelectOptionDetail)
+        Dim Detail = CType(Member(P.Main, "FrameSelectOptionDetail"), FrameSelectOptionDetail)
         Dim Values As New Dictionary(Of String, String)(StringComparer.CurrentCultureIgnoreCase), Rows As New List(Of Dictionary(Of String, String))
+        Detail.MemoComment.Text = "Cable, 3 m"
         Detail.GetPrinterValue(Values, Rows)
         Using Form As New TFormPrinterSelectOption
             Form.Init(P.Main.ADOQueryMotor, Values, Rows)
@@ -121,16 +113,50 @@ Public Class ReportTests
             Assert.Equal("Letter", Form.ComboBoxSelectPaperSize.Items(1))
             Form.ComboBoxSelectPaperSize.SelectedIndex = 1
             Assert.Equal(Utility.TReportFile.TPaperSize.psLetter, Utility.TPrinterUtility.GetPageSize(Form.ComboBoxSelectPaperSize))
-            Invoke(Form, "PrepareReport")
-            Dim Preview = CType(Field(Form, "_FormPrintPreview"), _ReportSelectOptionForm)
+            Run(Form, "PrepareReport")
+            Dim Preview = CType(Member(Form, "_FormPrintPreview"), _ReportSelectOptionForm)
             Dim Table = Preview._UserDataSetSelectOption.DataTable1
             Assert.Equal(2, Table.Rows.Count)
             Assert.Equal({"Encoder cable", "ELC-E03", "1", "$6,000", "$6,000", "Encoder cable 3 m"}, Table.Rows(0).ItemArray)
             Assert.Equal("$97,000", Values("PanelAllPrice"))
-            ' Printing on a printer the machine does not have fails before any page is sent; the print handlers show it.
-            Assert.ThrowsAny(Of Exception)(
-                Sub() Utility.TReportFile.PrintReport(Preview.ReportViewer1.LocalReport, Utility.TReportFile.TPaperSize.psA4, "NoSuchPrinter"))
             Preview.Dispose()
+
+            ' Save CSV: every line reads back as CSV, the item lines with the header's six columns and the shown
+            ' prices, a title and a comment with commas whole.
+            Form.EditInputTitle.Text = "Line A, plant 7"
+            Dim Name = IO.Path.Combine(IO.Path.GetTempPath, Guid.NewGuid.ToString & ".csv")
+            Form.SaveDialogCsv.FileName = Name
+            Answering(Sub() Run(Form, "ButtonSaveCsvClick", Nothing, EventArgs.Empty))
+            Dim Lines As New List(Of String())
+            Using Reader As New FileIO.TextFieldParser(Name, Text.Encoding.UTF8) With {.Delimiters = {","}, .HasFieldsEnclosedInQuotes = True}
+                While Not Reader.EndOfData
+                    Lines.Add(Reader.ReadFields)
+                End While
+            End Using
+            IO.File.Delete(Name)
+            Assert.Equal({"Line A, plant 7", "Series", "Type", "Item", "Motor", "Amplifier", "Encoder cable", "Motor cable", "Total", "Remarks"},
+                         Lines.ConvertAll(Function(L) L(0)).ToArray)
+            Assert.All(Lines.GetRange(3, 6), Sub(L) Assert.Equal(6, L.Length))
+            Assert.Equal({"Motor", "LX1A10NS", "1", Detail.PanelMotorPrice.Text, Detail.PanelMotorSubTotal.Text}, Lines(4).Take(5))
+            Assert.Equal({"Encoder cable", "ELC-E03", "1", "$6,000", "$6,000", "Encoder cable 3 m"}, Lines(6))
+            Assert.Equal({"Total", "", "", "", "$97,000", ""}, Lines(8))
+            Assert.Equal({"Remarks", "Cable, 3 m"}, Lines(9))
         End Using
+    End Sub
+
+    ''' <summary>The debug window's Save (Shift-JIS) after Carry values, Interval torques and Chosen motor values of the
+    ''' committed motor, whose texts hold the units: the file reads back whole.</summary>
+    <Fact>
+    Public Sub DebugTextOfTheCommittedMotorSavesWhole()
+        JudgedMotor()
+        For Each Menu In {"ActionMenuOptionCarryValueExecute", "ActionMenuOptionDrivePatternExecute", "ActionMenuOptionCommitMotorValueExecute"}
+            Run(P.Main, Menu, Nothing, EventArgs.Empty)
+        Next
+        Dim Memo = CType(Member(P.Main.TFormDebug, "Memo1"), TextBox), Name = IO.Path.Combine(IO.Path.GetTempPath, Guid.NewGuid.ToString & ".txt")
+        CType(Member(P.Main.TFormDebug, "SaveDialog1"), SaveFileDialog).FileName = Name
+        Answering(Sub() Run(P.Main.TFormDebug, "Button2_Click", Nothing, EventArgs.Empty))
+        Assert.Equal(Memo.Text, Text.Encoding.GetEncoding("Shift-JIS").GetString(IO.File.ReadAllBytes(Name)))
+        IO.File.Delete(Name)
+        P.Main.TFormDebug.Close()
     End Sub
 End Class

@@ -138,11 +138,11 @@ INSERT INTO s_message (msg_cd, msg_class, msg_control, msg_value) VALUES
   (5258, 'form_printer_torque', 'LRItem9Title', '%s'),
   (5259, 'form_printer_torque', 'LRItem10Title', '%s'),
   (5260, 'form_printer_torque', 'LRItemComment1', 'Results'),
-  (5261, 'form_printer_torque', 'LRItemComment2', 'Effective torque: %s N·m'),
+  (5261, 'form_printer_torque', 'LRItemComment2', 'Effective torque: %s N・m'),
   (5262, 'form_printer_torque', 'LRItemComment3', 'Load factor: %s %%'),
-  (5263, 'form_printer_torque', 'LRItemComment4', 'Maximum running torque: %s N·m'),
+  (5263, 'form_printer_torque', 'LRItemComment4', 'Maximum running torque: %s N・m'),
   (5264, 'form_printer_torque', 'LRItemComment5', 'Load factor: %s %%'),
-  (5265, 'form_printer_torque', 'LRItemComment6', 'Required maximum torque: %s N·m'),
+  (5265, 'form_printer_torque', 'LRItemComment6', 'Required maximum torque: %s N・m'),
   (5266, 'form_printer_torque', 'LRItemComment7', 'Load factor: %s %%');
 
 -- Regeneration report: %s titles and comments are filled by the program.
@@ -182,7 +182,8 @@ INSERT INTO s_message (msg_cd, msg_class, msg_control, msg_value) VALUES
   (5442, 'form_print_block', 'CsvTemplateBody', '{[%]FactorName[%]},{[%]OwnerFactorName[%]},{[%]BlockName[%]},{[%]WAout[%]},{[%]WJout[%]},{[%]Uout[%]},{[%]Hout[%]},{[%]Fout[%]},{[%]Vout[%]},{[%]JLout[%]},{[%]TFout[%]},{[%]TUout[%]},{[%]THout[%]},{[%]Aout[%]},{[%]Bout[%]}'),
   (5443, 'form_print_block', 'CsvTemplateFoot', 'Motor,{[%]FactorName[%]},Gear,{[%]GearMotor[%]},{[%]ReducingRatio[%]},{[%]GearInertia[%]},{[%]GearTorque[%]},{[%]GearEta[%]},{[%]BacklashValue[%]}' || char(13, 10) || 'External force,JLout,TFout,TUout,THout,Vout,Bout' || char(13, 10) || 'No external force,{[%]FF_JLout[%]},{[%]FF_TFout[%]},{[%]FF_TUout[%]},{[%]FF_THout[%]},{[%]FF_Vout[%]},{[%]FF_Bout[%]}' || char(13, 10) || 'Whole external force,{[%]TF_JLout[%]},{[%]TF_TFout[%]},{[%]TF_TUout[%]},{[%]TF_THout[%]},{[%]TF_Vout[%]},{[%]TF_Bout[%]}' || char(13, 10) || 'Partial external force,{[%]FT_JLout[%]},{[%]FT_TFout[%]},{[%]FT_TUout[%]},{[%]FT_THout[%]},{[%]FT_Vout[%]},{[%]FT_Bout[%]}' || char(13, 10) || 'Whole and partial external force,{[%]TT_JLout[%]},{[%]TT_TFout[%]},{[%]TT_TUout[%]},{[%]TT_THout[%]},{[%]TT_Vout[%]},{[%]TT_Bout[%]}');
 
--- Torque list texts and its CSV; the body uses the S-curve values when they differ.
+-- Torque list texts and its CSV; the body uses the S-curve values when they differ. Its Speed is formula 913's
+-- FSpeed, the load speed (Frequency * V): mm/min for a load moving straight, r/min for a turning one.
 INSERT INTO s_message (msg_cd, msg_class, msg_control, msg_value) VALUES
   (5460, 'form_print_torque', 'Time', 'Time'),
   (5461, 'form_print_torque', 'TimeMeasure', '[s]'),
@@ -190,21 +191,21 @@ INSERT INTO s_message (msg_cd, msg_class, msg_control, msg_value) VALUES
   (5463, 'form_print_torque', 'PreFrequencyMeasure', '[r/min]'),
   (5464, 'form_print_torque', 'Frequency', 'End speed'),
   (5465, 'form_print_torque', 'FrequencyMeasure', '[r/min]'),
-  (5466, 'form_print_torque', 'Speed', 'Speed'),
-  (5467, 'form_print_torque', 'SpeedMeasure', '[r/min]'),
+  (5466, 'form_print_torque', 'Speed', 'Load speed'),
+  (5467, 'form_print_torque', 'SpeedMeasure', '[mm/min or r/min]'),
   (5468, 'form_print_torque', 'Behavior', 'Operation'),
   (5469, 'form_print_torque', 'BehaviorMeasure', ''),
   (5470, 'form_print_torque', 'FrictionTorque', 'Friction torque'),
-  (5471, 'form_print_torque', 'FrictionTorqueMeasure', '[N·m]'),
+  (5471, 'form_print_torque', 'FrictionTorqueMeasure', '[N・m]'),
   (5472, 'form_print_torque', 'AdjustableSpeedTorque', 'Acceleration torque'),
-  (5473, 'form_print_torque', 'AdjustableSpeedTorqueMeasure', '[N·m]'),
+  (5473, 'form_print_torque', 'AdjustableSpeedTorqueMeasure', '[N・m]'),
   (5474, 'form_print_torque', 'AdjustableSpeedTorqueS', 'Acceleration torque (S curve)'),
   (5475, 'form_print_torque', 'StartingTorque', 'Starting torque'),
-  (5476, 'form_print_torque', 'StartingTorqueMeasure', '[N·m]'),
+  (5476, 'form_print_torque', 'StartingTorqueMeasure', '[N・m]'),
   (5477, 'form_print_torque', 'EpigeneConservation', 'Curve torque'),
-  (5478, 'form_print_torque', 'EpigeneConservationMeasure', '[N·m]'),
+  (5478, 'form_print_torque', 'EpigeneConservationMeasure', '[N・m]'),
   (5479, 'form_print_torque', 'IntervalTorque', 'Interval torque'),
-  (5480, 'form_print_torque', 'IntervalTorqueMeasure', '[N·m]'),
+  (5480, 'form_print_torque', 'IntervalTorqueMeasure', '[N・m]'),
   (5481, 'form_print_torque', 'IntervalTorqueS', 'Interval torque (S curve)'),
   (5482, 'form_print_torque', 'Row', 'Row %d'),
   (5483, 'form_print_torque', 'ReverseRotation', 'Reverse'),
@@ -240,7 +241,8 @@ INSERT INTO s_message (msg_cd, msg_class, msg_control, msg_value) VALUES
   (5520, 'form_print_discharge', 'CsvTemplateBody', '{[%]No[%]},{[%]Er[%]},{[%]Ec[%]},{[%]Em[%]},{[%]E[%]},{[%]T[%]},{[%]Pn[%]},{[%]Pm[%]},{[%]Behavior[%]}'),
   (5521, 'form_print_discharge', 'CsvTemplateFoot', 'Regenerative power [W],{[%]P[%]}' || char(13, 10) || 'Maximum momentary regenerative power [W],{[%]maxP[%]}' || char(13, 10) || 'Regeneration load factor [%],{[%]DischargeLoadFactor[%]}');
 
--- Option list print dialog (TFormPrinterSelectOption): captions, date format, CSV templates; the paper sizes are listed twice (code adds A4, Letter).
+-- Option list print dialog (TFormPrinterSelectOption): captions, date format, CSV templates (the fields that can hold a comma in
+-- double quotes); the paper sizes in GetPageSize's order, A4 then Letter.
 INSERT INTO s_message (msg_cd, msg_class, msg_control, msg_value) VALUES
   (5550, 'form_printer_select_option', 'WindowCaption', 'Print the option list'),
   (5551, 'form_printer_select_option', 'FormatDateTime', 'yyyy/mm/dd'),
@@ -250,10 +252,10 @@ INSERT INTO s_message (msg_cd, msg_class, msg_control, msg_value) VALUES
   (5555, 'form_printer_select_option', 'SaveDialogCsv.InitialDir', ''),
   (5556, 'form_printer_select_option', 'ComboBoxSelectPaperSize', 'A4'),
   (5557, 'form_printer_select_option', 'ComboBoxSelectPaperSize', 'Letter'),
-  (5558, 'form_printer_select_option', 'CsvTemplateHead', '{[%]InputTitle[%]},{[%]CurrentDate[%]}' || char(13, 10) || 'Series,{[%]PanelMotorSeries[%]}' || char(13, 10) || 'Type,{[%]PanelMotorType[%]}' || char(13, 10) || 'Item,Model,Qty,Price,Subtotal,Note' || char(13, 10) || 'Motor,{[%]PanelMotorNumber[%]},{[%]ComboBoxMotorQty[%]},{[%]PanelMotorPrice[%]},{[%]PanelMotorSubTotal[%]},{[%]LabelOutput[%]} {[%]LabelBrake[%]}' || char(13, 10) || 'Amplifier,{[%]PanelAmpNumber[%]},{[%]ComboBoxAmpQty[%]},{[%]PanelAmpPrice[%]},{[%]PanelAmpSubTotal[%]},{[%]LabelPhase[%]} {[%]LabelSupply[%]}'),
-  (5559, 'form_printer_select_option', 'CsvTemplateHead_Brushless', '{[%]InputTitle[%]},{[%]CurrentDate[%]}' || char(13, 10) || 'Series,{[%]PanelMotorSeries[%]}' || char(13, 10) || 'Type,{[%]PanelMotorType[%]}' || char(13, 10) || 'Item,Model,Qty,Price,Subtotal,Note' || char(13, 10) || 'Motor,{[%]PanelMotorNumber[%]},{[%]ComboBoxMotorQty[%]},{[%]PanelMotorPrice[%]},{[%]PanelMotorSubTotal[%]},{[%]LabelOutput[%]} {[%]LabelBrake[%]}' || char(13, 10) || 'Gear head,{[%]PanelGearHead[%]},1,{[%]PanelGearHeadPrice[%]},{[%]PanelGearHeadPrice[%]},' || char(13, 10) || 'Amplifier,{[%]PanelAmpNumber[%]},{[%]ComboBoxAmpQty[%]},{[%]PanelAmpPrice[%]},{[%]PanelAmpSubTotal[%]},{[%]LabelPhase[%]} {[%]LabelSupply[%]}'),
-  (5560, 'form_printer_select_option', 'CsvTemplateBody', '{[%]Title[%]},{[%]PartsName[%]},{[%]Qty[%]},{[%]Price[%]},{[%]SubTotal[%]},{[%]PrintMessage[%]}'),
-  (5561, 'form_printer_select_option', 'CsvTemplateFoot', 'Total,,,,{[%]PanelAllPrice[%]},' || char(13, 10) || 'Remarks,{[%]EditComment[%]}'),
+  (5558, 'form_printer_select_option', 'CsvTemplateHead', '"{[%]InputTitle[%]}",{[%]CurrentDate[%]}' || char(13, 10) || 'Series,{[%]PanelMotorSeries[%]}' || char(13, 10) || 'Type,{[%]PanelMotorType[%]}' || char(13, 10) || 'Item,Model,Qty,Price,Subtotal,Note' || char(13, 10) || 'Motor,{[%]PanelMotorNumber[%]},{[%]ComboBoxMotorQty[%]},"{[%]PanelMotorPrice[%]}","{[%]PanelMotorSubTotal[%]}","{[%]LabelOutput[%]} {[%]LabelBrake[%]}"' || char(13, 10) || 'Amplifier,{[%]PanelAmpNumber[%]},{[%]ComboBoxAmpQty[%]},"{[%]PanelAmpPrice[%]}","{[%]PanelAmpSubTotal[%]}","{[%]LabelPhase[%]} {[%]LabelSupply[%]}"'),
+  (5559, 'form_printer_select_option', 'CsvTemplateHead_Brushless', '"{[%]InputTitle[%]}",{[%]CurrentDate[%]}' || char(13, 10) || 'Series,{[%]PanelMotorSeries[%]}' || char(13, 10) || 'Type,{[%]PanelMotorType[%]}' || char(13, 10) || 'Item,Model,Qty,Price,Subtotal,Note' || char(13, 10) || 'Motor,{[%]PanelMotorNumber[%]},{[%]ComboBoxMotorQty[%]},"{[%]PanelMotorPrice[%]}","{[%]PanelMotorSubTotal[%]}","{[%]LabelOutput[%]} {[%]LabelBrake[%]}"' || char(13, 10) || 'Gear head,{[%]PanelGearHead[%]},1,"{[%]PanelGearHeadPrice[%]}","{[%]PanelGearHeadPrice[%]}",' || char(13, 10) || 'Amplifier,{[%]PanelAmpNumber[%]},{[%]ComboBoxAmpQty[%]},"{[%]PanelAmpPrice[%]}","{[%]PanelAmpSubTotal[%]}","{[%]LabelPhase[%]} {[%]LabelSupply[%]}"'),
+  (5560, 'form_printer_select_option', 'CsvTemplateBody', '"{[%]Title[%]}",{[%]PartsName[%]},{[%]Qty[%]},"{[%]Price[%]}","{[%]SubTotal[%]}","{[%]PrintMessage[%]}"'),
+  (5561, 'form_printer_select_option', 'CsvTemplateFoot', 'Total,,,,"{[%]PanelAllPrice[%]}",' || char(13, 10) || 'Remarks,"{[%]EditComment[%]}"'),
   (5562, 'form_printer_select_option', 'LabelSelectPrinter', 'Printer'),
   (5563, 'form_printer_select_option', 'LabelSelectPaperSize', 'Paper size'),
   (5564, 'form_printer_select_option', 'LabelInputTitle', 'Title'),

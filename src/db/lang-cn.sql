@@ -73,7 +73,7 @@ WITH t(en, tr) AS (VALUES
  ('The amplifier needs a 200 V supply.', '此驱动器需要200 V电源。'),
  ('The amplifier needs a 100 V supply.', '此驱动器需要100 V电源。'),
  ('The amplifier needs a three-phase 200 V supply.', '此驱动器需要三相200 V电源。'),
- ('The amplifier needs a single-phase 200 V supply.', '此驱动器需要单相200 V电源。'),
+ ('The amplifier needs a single-phase supply.', '此驱动器需要单相电源。'),
  ('This element cannot be attached here.', '此要素不能连接在此处。'),
  ('This element cannot be removed: the elements before and after it do not fit together.', '无法删除此要素：其前后的要素无法连接。'),
  ('Enter an acceleration time.', '请输入加速时间。'),
@@ -90,7 +90,7 @@ WITH t(en, tr) AS (VALUES
  ('The element was not found.', '未找到要素。'),
  ('At most two external forces can act in marked intervals.', '指定区间内最多只能作用两个外力。'),
  ('The pattern cannot be converted. Switch and start an empty pattern?', '无法转换曲线。是否切换并从空曲线开始？'),
- ('The peak factor must be 1 or more.', '峰值系数必须大于或等于1。'),
+ ('The peak factor must be a number.', '峰值系数必须是数字。'),
  ('No CAD data for this motor.', '没有此电机的CAD数据。'),
  ('The project file could not be read.', '无法读取项目文件。'),
  ('Elements', '要素'),
@@ -123,6 +123,7 @@ WITH t(en, tr) AS (VALUES
  ('Deceleration time', '减速时间'),
  ('Acceleration', '加速度'),
  ('Load speed', '负载速度'),
+ ('[mm/min or r/min]', '[mm/min 或 r/min]'),
  ('Angle', '角度'),
  ('Angular acceleration', '角加速度'),
  ('Force 1', '外力 1'),
@@ -183,7 +184,7 @@ WITH t(en, tr) AS (VALUES
  ('Commit', '确定'),
  ('Close', '关闭'),
  ('Torque pattern', '转矩曲线'),
- ('Torque [N·m]', '转矩 [N·m]'),
+ ('Torque [N・m]', '转矩 [N・m]'),
  ('Acceleration curve: ', '加减速曲线: '),
  ('  modulus ', '  系数 '),
  ('Motor specification', '电机规格'),
@@ -324,10 +325,10 @@ WITH t(en, tr) AS (VALUES
  ('Backlash A', '背隙 A'),
  ('Backlash B', '背隙 B'),
  ('Results', '结果'),
- ('Effective torque: %s N·m', '有效转矩: %s N·m'),
+ ('Effective torque: %s N・m', '有效转矩: %s N・m'),
  ('Load factor: %s %%', '负载率: %s %%'),
- ('Maximum running torque: %s N·m', '最大运行转矩: %s N·m'),
- ('Required maximum torque: %s N·m', '所需最大转矩: %s N·m'),
+ ('Maximum running torque: %s N・m', '最大运行转矩: %s N・m'),
+ ('Required maximum torque: %s N・m', '所需最大转矩: %s N・m'),
  ('Operation', '动作'),
  ('Regenerative power: %s W', '再生功率: %s W'),
  ('Maximum momentary regenerative power: %s W', '最大瞬时再生功率: %s W'),
@@ -403,9 +404,9 @@ UPDATE s_message SET msg_value = '电机,{[%]FactorName[%]},减速机,{[%]GearMo
 UPDATE s_message SET msg_value = '行,{[%]Time[%]} {[%]TimeMeasure[%]},{[%]PreFrequency[%]} {[%]PreFrequencyMeasure[%]},{[%]Frequency[%]} {[%]FrequencyMeasure[%]},{[%]Speed[%]} {[%]SpeedMeasure[%]},{[%]Behavior[%]} {[%]BehaviorMeasure[%]},{[%]FrictionTorque[%]} {[%]FrictionTorqueMeasure[%]},{[%]AdjustableSpeedTorque[%]} {[%]AdjustableSpeedTorqueMeasure[%]},{[%]StartingTorque[%]} {[%]StartingTorqueMeasure[%]},{[%]EpigeneConservation[%]} {[%]EpigeneConservationMeasure[%]},{[%]IntervalTorque[%]} {[%]IntervalTorqueMeasure[%]}' WHERE msg_cd = 5486;
 UPDATE s_message SET msg_value = '有效转矩,{[%]EffectiveTorque[%]},负载率,{[%]EffectiveTorqueLoadFactor[%]}' || char(13, 10) || '最大运行转矩,{[%]MotorRunningTorqueMax[%]},负载率,{[%]MotorRunningTorqueMaxLoadFactor[%]}' || char(13, 10) || '所需最大转矩,{[%]NecessityMaxTorque[%]},负载率,{[%]NecessityMaxTorqueLoadFactor[%]}' WHERE msg_cd = 5489;
 UPDATE s_message SET msg_value = '再生功率 [W],{[%]P[%]}' || char(13, 10) || '最大瞬时再生功率 [W],{[%]maxP[%]}' || char(13, 10) || '再生负载率 [%],{[%]DischargeLoadFactor[%]}' WHERE msg_cd = 5521;
-UPDATE s_message SET msg_value = '{[%]InputTitle[%]},{[%]CurrentDate[%]}' || char(13, 10) || '系列,{[%]PanelMotorSeries[%]}' || char(13, 10) || '类型,{[%]PanelMotorType[%]}' || char(13, 10) || '项目,型号,数量,价格,小计,备注' || char(13, 10) || '电机,{[%]PanelMotorNumber[%]},{[%]ComboBoxMotorQty[%]},{[%]PanelMotorPrice[%]},{[%]PanelMotorSubTotal[%]},{[%]LabelOutput[%]} {[%]LabelBrake[%]}' || char(13, 10) || '驱动器,{[%]PanelAmpNumber[%]},{[%]ComboBoxAmpQty[%]},{[%]PanelAmpPrice[%]},{[%]PanelAmpSubTotal[%]},{[%]LabelPhase[%]} {[%]LabelSupply[%]}' WHERE msg_cd = 5558;
-UPDATE s_message SET msg_value = '{[%]InputTitle[%]},{[%]CurrentDate[%]}' || char(13, 10) || '系列,{[%]PanelMotorSeries[%]}' || char(13, 10) || '类型,{[%]PanelMotorType[%]}' || char(13, 10) || '项目,型号,数量,价格,小计,备注' || char(13, 10) || '电机,{[%]PanelMotorNumber[%]},{[%]ComboBoxMotorQty[%]},{[%]PanelMotorPrice[%]},{[%]PanelMotorSubTotal[%]},{[%]LabelOutput[%]} {[%]LabelBrake[%]}' || char(13, 10) || '减速机,{[%]PanelGearHead[%]},1,{[%]PanelGearHeadPrice[%]},{[%]PanelGearHeadPrice[%]},' || char(13, 10) || '驱动器,{[%]PanelAmpNumber[%]},{[%]ComboBoxAmpQty[%]},{[%]PanelAmpPrice[%]},{[%]PanelAmpSubTotal[%]},{[%]LabelPhase[%]} {[%]LabelSupply[%]}' WHERE msg_cd = 5559;
-UPDATE s_message SET msg_value = '合计,,,,{[%]PanelAllPrice[%]},' || char(13, 10) || '备注,{[%]EditComment[%]}' WHERE msg_cd = 5561;
+UPDATE s_message SET msg_value = '"{[%]InputTitle[%]}",{[%]CurrentDate[%]}' || char(13, 10) || '系列,{[%]PanelMotorSeries[%]}' || char(13, 10) || '类型,{[%]PanelMotorType[%]}' || char(13, 10) || '项目,型号,数量,价格,小计,备注' || char(13, 10) || '电机,{[%]PanelMotorNumber[%]},{[%]ComboBoxMotorQty[%]},"{[%]PanelMotorPrice[%]}","{[%]PanelMotorSubTotal[%]}","{[%]LabelOutput[%]} {[%]LabelBrake[%]}"' || char(13, 10) || '驱动器,{[%]PanelAmpNumber[%]},{[%]ComboBoxAmpQty[%]},"{[%]PanelAmpPrice[%]}","{[%]PanelAmpSubTotal[%]}","{[%]LabelPhase[%]} {[%]LabelSupply[%]}"' WHERE msg_cd = 5558;
+UPDATE s_message SET msg_value = '"{[%]InputTitle[%]}",{[%]CurrentDate[%]}' || char(13, 10) || '系列,{[%]PanelMotorSeries[%]}' || char(13, 10) || '类型,{[%]PanelMotorType[%]}' || char(13, 10) || '项目,型号,数量,价格,小计,备注' || char(13, 10) || '电机,{[%]PanelMotorNumber[%]},{[%]ComboBoxMotorQty[%]},"{[%]PanelMotorPrice[%]}","{[%]PanelMotorSubTotal[%]}","{[%]LabelOutput[%]} {[%]LabelBrake[%]}"' || char(13, 10) || '减速机,{[%]PanelGearHead[%]},1,"{[%]PanelGearHeadPrice[%]}","{[%]PanelGearHeadPrice[%]}",' || char(13, 10) || '驱动器,{[%]PanelAmpNumber[%]},{[%]ComboBoxAmpQty[%]},"{[%]PanelAmpPrice[%]}","{[%]PanelAmpSubTotal[%]}","{[%]LabelPhase[%]} {[%]LabelSupply[%]}"' WHERE msg_cd = 5559;
+UPDATE s_message SET msg_value = '合计,,,,"{[%]PanelAllPrice[%]}",' || char(13, 10) || '备注,"{[%]EditComment[%]}"' WHERE msg_cd = 5561;
 WITH b(en, tr) AS (VALUES
  ('Rotary transmission', '旋转传动'),
  ('Rotary to linear', '旋转→直线'),

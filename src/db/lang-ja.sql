@@ -73,7 +73,7 @@ WITH t(en, tr) AS (VALUES
  ('The amplifier needs a 200 V supply.', 'このアンプには200 V電源が必要です。'),
  ('The amplifier needs a 100 V supply.', 'このアンプには100 V電源が必要です。'),
  ('The amplifier needs a three-phase 200 V supply.', 'このアンプには三相200 V電源が必要です。'),
- ('The amplifier needs a single-phase 200 V supply.', 'このアンプには単相200 V電源が必要です。'),
+ ('The amplifier needs a single-phase supply.', 'このアンプには単相電源が必要です。'),
  ('This element cannot be attached here.', 'この要素はここに接続できません。'),
  ('This element cannot be removed: the elements before and after it do not fit together.', 'この要素は削除できません。前後の要素が接続できなくなります。'),
  ('Enter an acceleration time.', '加速時間を入力してください。'),
@@ -90,7 +90,7 @@ WITH t(en, tr) AS (VALUES
  ('The element was not found.', '要素が見つかりません。'),
  ('At most two external forces can act in marked intervals.', '指定区間に作用する外力は2つまでです。'),
  ('The pattern cannot be converted. Switch and start an empty pattern?', 'パターンを変換できません。切り替えて空のパターンから始めますか？'),
- ('The peak factor must be 1 or more.', 'ピーク係数は1以上にしてください。'),
+ ('The peak factor must be a number.', 'ピーク係数には数値を入力してください。'),
  ('No CAD data for this motor.', 'このモーターのCADデータはありません。'),
  ('The project file could not be read.', 'プロジェクトファイルを読み込めませんでした。'),
  ('Elements', '要素'),
@@ -123,6 +123,7 @@ WITH t(en, tr) AS (VALUES
  ('Deceleration time', '減速時間'),
  ('Acceleration', '加速度'),
  ('Load speed', '負荷速度'),
+ ('[mm/min or r/min]', '[mm/min または r/min]'),
  ('Angle', '角度'),
  ('Angular acceleration', '角加速度'),
  ('Force 1', '外力 1'),
@@ -183,7 +184,7 @@ WITH t(en, tr) AS (VALUES
  ('Commit', '確定'),
  ('Close', '閉じる'),
  ('Torque pattern', 'トルクパターン'),
- ('Torque [N·m]', 'トルク [N·m]'),
+ ('Torque [N・m]', 'トルク [N・m]'),
  ('Acceleration curve: ', '加減速カーブ: '),
  ('  modulus ', '  係数 '),
  ('Motor specification', 'モーター仕様'),
@@ -324,10 +325,10 @@ WITH t(en, tr) AS (VALUES
  ('Backlash A', 'バックラッシ A'),
  ('Backlash B', 'バックラッシ B'),
  ('Results', '結果'),
- ('Effective torque: %s N·m', '実効トルク: %s N·m'),
+ ('Effective torque: %s N・m', '実効トルク: %s N・m'),
  ('Load factor: %s %%', '負荷率: %s %%'),
- ('Maximum running torque: %s N·m', '最大運転トルク: %s N·m'),
- ('Required maximum torque: %s N·m', '必要最大トルク: %s N·m'),
+ ('Maximum running torque: %s N・m', '最大運転トルク: %s N・m'),
+ ('Required maximum torque: %s N・m', '必要最大トルク: %s N・m'),
  ('Operation', '動作'),
  ('Regenerative power: %s W', '回生電力: %s W'),
  ('Maximum momentary regenerative power: %s W', '最大瞬時回生電力: %s W'),
@@ -403,9 +404,9 @@ UPDATE s_message SET msg_value = 'モーター,{[%]FactorName[%]},ギヤ,{[%]Gea
 UPDATE s_message SET msg_value = '行,{[%]Time[%]} {[%]TimeMeasure[%]},{[%]PreFrequency[%]} {[%]PreFrequencyMeasure[%]},{[%]Frequency[%]} {[%]FrequencyMeasure[%]},{[%]Speed[%]} {[%]SpeedMeasure[%]},{[%]Behavior[%]} {[%]BehaviorMeasure[%]},{[%]FrictionTorque[%]} {[%]FrictionTorqueMeasure[%]},{[%]AdjustableSpeedTorque[%]} {[%]AdjustableSpeedTorqueMeasure[%]},{[%]StartingTorque[%]} {[%]StartingTorqueMeasure[%]},{[%]EpigeneConservation[%]} {[%]EpigeneConservationMeasure[%]},{[%]IntervalTorque[%]} {[%]IntervalTorqueMeasure[%]}' WHERE msg_cd = 5486;
 UPDATE s_message SET msg_value = '実効トルク,{[%]EffectiveTorque[%]},負荷率,{[%]EffectiveTorqueLoadFactor[%]}' || char(13, 10) || '最大運転トルク,{[%]MotorRunningTorqueMax[%]},負荷率,{[%]MotorRunningTorqueMaxLoadFactor[%]}' || char(13, 10) || '必要最大トルク,{[%]NecessityMaxTorque[%]},負荷率,{[%]NecessityMaxTorqueLoadFactor[%]}' WHERE msg_cd = 5489;
 UPDATE s_message SET msg_value = '回生電力 [W],{[%]P[%]}' || char(13, 10) || '最大瞬時回生電力 [W],{[%]maxP[%]}' || char(13, 10) || '回生負荷率 [%],{[%]DischargeLoadFactor[%]}' WHERE msg_cd = 5521;
-UPDATE s_message SET msg_value = '{[%]InputTitle[%]},{[%]CurrentDate[%]}' || char(13, 10) || 'シリーズ,{[%]PanelMotorSeries[%]}' || char(13, 10) || '種類,{[%]PanelMotorType[%]}' || char(13, 10) || '項目,型式,数量,価格,小計,備考' || char(13, 10) || 'モーター,{[%]PanelMotorNumber[%]},{[%]ComboBoxMotorQty[%]},{[%]PanelMotorPrice[%]},{[%]PanelMotorSubTotal[%]},{[%]LabelOutput[%]} {[%]LabelBrake[%]}' || char(13, 10) || 'アンプ,{[%]PanelAmpNumber[%]},{[%]ComboBoxAmpQty[%]},{[%]PanelAmpPrice[%]},{[%]PanelAmpSubTotal[%]},{[%]LabelPhase[%]} {[%]LabelSupply[%]}' WHERE msg_cd = 5558;
-UPDATE s_message SET msg_value = '{[%]InputTitle[%]},{[%]CurrentDate[%]}' || char(13, 10) || 'シリーズ,{[%]PanelMotorSeries[%]}' || char(13, 10) || '種類,{[%]PanelMotorType[%]}' || char(13, 10) || '項目,型式,数量,価格,小計,備考' || char(13, 10) || 'モーター,{[%]PanelMotorNumber[%]},{[%]ComboBoxMotorQty[%]},{[%]PanelMotorPrice[%]},{[%]PanelMotorSubTotal[%]},{[%]LabelOutput[%]} {[%]LabelBrake[%]}' || char(13, 10) || 'ギヤヘッド,{[%]PanelGearHead[%]},1,{[%]PanelGearHeadPrice[%]},{[%]PanelGearHeadPrice[%]},' || char(13, 10) || 'アンプ,{[%]PanelAmpNumber[%]},{[%]ComboBoxAmpQty[%]},{[%]PanelAmpPrice[%]},{[%]PanelAmpSubTotal[%]},{[%]LabelPhase[%]} {[%]LabelSupply[%]}' WHERE msg_cd = 5559;
-UPDATE s_message SET msg_value = '合計,,,,{[%]PanelAllPrice[%]},' || char(13, 10) || '備考,{[%]EditComment[%]}' WHERE msg_cd = 5561;
+UPDATE s_message SET msg_value = '"{[%]InputTitle[%]}",{[%]CurrentDate[%]}' || char(13, 10) || 'シリーズ,{[%]PanelMotorSeries[%]}' || char(13, 10) || '種類,{[%]PanelMotorType[%]}' || char(13, 10) || '項目,型式,数量,価格,小計,備考' || char(13, 10) || 'モーター,{[%]PanelMotorNumber[%]},{[%]ComboBoxMotorQty[%]},"{[%]PanelMotorPrice[%]}","{[%]PanelMotorSubTotal[%]}","{[%]LabelOutput[%]} {[%]LabelBrake[%]}"' || char(13, 10) || 'アンプ,{[%]PanelAmpNumber[%]},{[%]ComboBoxAmpQty[%]},"{[%]PanelAmpPrice[%]}","{[%]PanelAmpSubTotal[%]}","{[%]LabelPhase[%]} {[%]LabelSupply[%]}"' WHERE msg_cd = 5558;
+UPDATE s_message SET msg_value = '"{[%]InputTitle[%]}",{[%]CurrentDate[%]}' || char(13, 10) || 'シリーズ,{[%]PanelMotorSeries[%]}' || char(13, 10) || '種類,{[%]PanelMotorType[%]}' || char(13, 10) || '項目,型式,数量,価格,小計,備考' || char(13, 10) || 'モーター,{[%]PanelMotorNumber[%]},{[%]ComboBoxMotorQty[%]},"{[%]PanelMotorPrice[%]}","{[%]PanelMotorSubTotal[%]}","{[%]LabelOutput[%]} {[%]LabelBrake[%]}"' || char(13, 10) || 'ギヤヘッド,{[%]PanelGearHead[%]},1,"{[%]PanelGearHeadPrice[%]}","{[%]PanelGearHeadPrice[%]}",' || char(13, 10) || 'アンプ,{[%]PanelAmpNumber[%]},{[%]ComboBoxAmpQty[%]},"{[%]PanelAmpPrice[%]}","{[%]PanelAmpSubTotal[%]}","{[%]LabelPhase[%]} {[%]LabelSupply[%]}"' WHERE msg_cd = 5559;
+UPDATE s_message SET msg_value = '合計,,,,"{[%]PanelAllPrice[%]}",' || char(13, 10) || '備考,"{[%]EditComment[%]}"' WHERE msg_cd = 5561;
 WITH b(en, tr) AS (VALUES
  ('Rotary transmission', '回転伝達'),
  ('Rotary to linear', '回転→直動'),
