@@ -1,6 +1,5 @@
 Imports System.IO
 Imports System.Linq
-Imports System.Reflection
 Imports System.Xml
 Imports Elvira
 

@@ -1,7 +1,6 @@
 Imports System.Data
 Imports System.Drawing
 Imports System.Linq
-Imports System.Reflection
 Imports System.Text.RegularExpressions
 Imports Elvira
 Imports Lang = Elvira.Utility.TUserLanguage

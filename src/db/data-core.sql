@@ -268,7 +268,7 @@ INSERT INTO s_message (msg_cd, msg_class, msg_control, msg_value, msg_symbol) VA
  (6121, 'form_user_factor', 'DefaultImageCheckError', 'The image file does not exist.', NULL),
  (6122, 'form_user_factor', 'SelectImageCheckError', 'The image file for the selected state does not exist.', NULL),
  (6123, 'form_user_factor', 'DragImageCheckError', 'The image file for dragging does not exist.', NULL),
- (6124, 'form_user_factor', 'UserFactorNameCheck', 'The name is empty or contains characters that a file name cannot hold.', NULL),
+ (6124, 'form_user_factor', 'UserFactorNameCheck', 'The name contains characters that a file name cannot hold.', NULL),
  (6125, 'form_user_factor', 'UserFactorUpdateCheck', 'A user element with this name exists. Replace it?', NULL),
  (6126, 'form_user_factor', 'UserFactorDeleteCheck', 'Delete this user element?', NULL),
  (6127, 'form_user_factor', 'UserFactorMissingCheck', 'The user element file was not found.', NULL),

@@ -387,7 +387,7 @@ WITH t(en, tr) AS (VALUES
  ('The image file does not exist.', '图像文件不存在。'),
  ('The image file for the selected state does not exist.', '选中状态的图像文件不存在。'),
  ('The image file for dragging does not exist.', '拖动时的图像文件不存在。'),
- ('The name is empty or contains characters that a file name cannot hold.', '名称为空或含有文件名不能使用的字符。'),
+ ('The name contains characters that a file name cannot hold.', '名称含有文件名不能使用的字符。'),
  ('A user element with this name exists. Replace it?', '已存在同名用户要素。是否替换？'),
  ('Delete this user element?', '是否删除此用户要素？'),
  ('The user element file was not found.', '未找到用户要素文件。'),

@@ -387,7 +387,7 @@ WITH t(en, tr) AS (VALUES
  ('The image file does not exist.', '画像ファイルがありません。'),
  ('The image file for the selected state does not exist.', '選択時の画像ファイルがありません。'),
  ('The image file for dragging does not exist.', 'ドラッグ時の画像ファイルがありません。'),
- ('The name is empty or contains characters that a file name cannot hold.', '名前が空か、ファイル名に使えない文字が含まれています。'),
+ ('The name contains characters that a file name cannot hold.', '名前にファイル名に使えない文字が含まれています。'),
  ('A user element with this name exists. Replace it?', 'この名前のユーザー要素があります。置き換えますか？'),
  ('Delete this user element?', 'このユーザー要素を削除しますか？'),
  ('The user element file was not found.', 'ユーザー要素ファイルが見つかりません。'),
