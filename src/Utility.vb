@@ -1011,6 +1011,7 @@ L0:
         Console.WriteLine(msg)
         Return False
       End If
+      m_doc.DefaultPageSettings.PaperSize = PrinterSettings.DefaultPageSettings.PaperSize
       AddHandler m_doc.PrintPage, AddressOf PrintPage
       ' Print raises every PrintPage event before it returns, so the page streams are still open
       ' while pages are drawn.
