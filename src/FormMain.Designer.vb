@@ -488,12 +488,12 @@ Partial Class FormMain
         'SaveDialogXml
         '
         Me.SaveDialogXml.DefaultExt = "pmb"
-        Me.SaveDialogXml.Filter = "*.pmb|*.*"
+        Me.SaveDialogXml.Filter = "*.pmb|*.pmb"
         '
         'OpenDialogXml
         '
         Me.OpenDialogXml.DefaultExt = "pmb"
-        Me.OpenDialogXml.Filter = "*.pmb|*.*"
+        Me.OpenDialogXml.Filter = "*.pmb|*.pmb"
         '
         'BackgroundWorker1
         '
