@@ -419,6 +419,7 @@ Public Class FormMain
             End Select
             OptionMotor(FrameSelectOptionSeries.GetData())
         Catch ex As System.Exception
+            System.Windows.Forms.MessageBox.Show(ex.Message, "UnitFormMain.vb: FormMain.FrameSelectOptionSecriesButtonSelectOptionOnClick")
             Exit Sub
             ' error process
         Finally
@@ -670,8 +671,8 @@ Public Class FormMain
 
             Dim arg As String() = Environment.GetCommandLineArgs
             FXMLDocument.RemoveAll()
-            ' The caller has already checked that arg(1) exists. Only a missing file is handled
-            ' here, and the caption is updated either way.
+            ' The caller has already checked that arg(1) exists. A file that cannot be read is
+            ' handled here, and the caption is updated either way.
             FXMLDocument.Load(arg(1))
 
             ' The file name is kept only when the restore succeeded.
@@ -679,7 +680,7 @@ Public Class FormMain
                 FConfigFileName = arg(1)
             End If
 
-        Catch ex As System.IO.FileNotFoundException
+        Catch ex As System.Exception
             FConfigFileName = ""
             TrMessageDlg.MessageDlgEx(ex.Message, MessageBoxIcon.Exclamation, MessageBoxButtons.OK, 0)
         End Try
@@ -841,6 +842,7 @@ Public Class FormMain
                 End If
             Catch ex As System.Exception
                 System.Windows.Forms.MessageBox.Show(ex.Message, "UnitFromMain.vb: FormMain.LoadFromXML")
+                Return False
             Finally
                 FFrameChoiceMotor.LoadingStatus = False
                 FrameSelectOptionSeries.LoadingStatus = False
@@ -1297,6 +1299,7 @@ Public Class FormMain
             Reboot = form.Reboot
 
         Catch ex As Exception
+            MsgBox(ex.Message)
 
         Finally
             form.Dispose()
@@ -1316,6 +1319,7 @@ Public Class FormMain
             form.ShowDialog()
 
         Catch ex As Exception
+            MsgBox(ex.Message)
 
         Finally
             form.Dispose()
@@ -1394,10 +1398,9 @@ Public Class FormMain
         Dim ChkNum As String
 
         ' Worked example: Base 3.1.2 and Chk 3.0.5 give BaseNum and ChkNum 3, which match. FBase
-        ' then becomes 1.2 and FChk 0.5 for the next call. A one-character value is compared
-        ' whole. A longer value without a dot, in either argument, gives InStr 0, and Mid with
-        ' length -1 raises.
-        If Base.Length > 1 Then                                                 '拡張版
+        ' then becomes 1.2 and FChk 0.5 for the next call. When either argument has no dot,
+        ' both values are compared whole.
+        If InStr(Base, ".") > 0 AndAlso InStr(Chk, ".") > 0 Then                '拡張版
 
             BaseNum = Mid(Base, 1, InStr(Base, ".") - 1)  '第１バージョン番号
 
@@ -1928,8 +1931,8 @@ Public Class FormMain
 
         ' With a commit motor set, the validation below is skipped.
         If FCommitMotor IsNot Nothing Then
-            FrameInputPattern.FrameShowState = (PageControlMotorSelect.TabIndex = 1)
-            Select Case PageControlMotorSelect.TabIndex
+            FrameInputPattern.FrameShowState = (PageControlMotorSelect.SelectedIndex = 1)
+            Select Case PageControlMotorSelect.SelectedIndex
                 Case 0
                     FrameChoiceFactor.SetDefultFocus()
             End Select
@@ -2026,7 +2029,7 @@ Public Class FormMain
 
         End Select
 
-        FrameInputPattern.FrameShowState = (PageControlMotorSelect.TabIndex = 1)
+        FrameInputPattern.FrameShowState = (PageControlMotorSelect.SelectedIndex = 1)
 
     End Sub
 
@@ -2104,7 +2107,8 @@ Public Class FormMain
             .DatasetClear()
             .SQLClear()
 
-            If FileName.IndexOf("http://", StringComparison.OrdinalIgnoreCase) < 0 Then
+            If FileName.IndexOf("http://", StringComparison.OrdinalIgnoreCase) < 0 AndAlso _
+               FileName.IndexOf("https://", StringComparison.OrdinalIgnoreCase) < 0 Then
                 FileName = System.IO.Path.Combine(Application.StartupPath, FileName)
             End If
 
