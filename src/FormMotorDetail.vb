@@ -754,6 +754,10 @@ Public Class FormMotorDetail
             '通常の描画処理（罫線・境界等）を済ます
             e.Paint(e.ClipBounds, PaintParts)
 
+            foreBrush.Dispose()
+            brushG.Dispose()
+            brushC.Dispose()
+            sf.Dispose()
             e.Handled = True
         End Sub
 
@@ -769,7 +773,9 @@ Public Class FormMotorDetail
                 Close()
 
             Catch E1 As SystemException
-                MessageBox.Show("", E1.Message, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                MessageBox.Show(E1.Message, "", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            Finally
+                Cursor = Cursors.Default
             End Try
 
         End Sub
@@ -791,6 +797,7 @@ Public Class FormMotorDetail
                 FormMain.MotorPrintEditHeader = PrintWnd.EditHeader.Text
                 FormMain.MotorPrintMemoComment = PrintWnd.MemoComment.Text
             Finally
+                PrintWnd.Dispose()
                 PrintWnd = Nothing
             End Try
         End Sub
@@ -904,6 +911,10 @@ Public Class FormMotorDetail
 
             End With
 
+            brushG.Dispose()
+            brushC.Dispose()
+            Brush0.Dispose()
+            sf.Dispose()
             e.Handled = True
         End Sub
 
