@@ -148,8 +148,8 @@ Public Class FramePowerParts
 
     End Sub
     ''' <summary>
-    ''' Returns False only when no row matches and FAmpURL is cleared. Otherwise FAmpURL holds the
-    ''' first row's url.
+    ''' Returns False when no row matches or the lookup fails, and FAmpURL is then cleared. Otherwise
+    ''' FAmpURL holds the first row's url.
     ''' </summary>
     Private Function _CheckPcomHasThisAmp(ByVal AmpNumber As String) As Boolean
         'pcom add start amp
@@ -171,6 +171,8 @@ Public Class FramePowerParts
 
         Catch ex As Exception
             MessageBox.Show(ex.Message, "UntFramePowerParts.vb: _CheckPcomHasThisAmp")
+            FAmpURL = ""
+            Return False
         Finally
             FQuery.DatasetClear()
             FQuery.SQLClear()
