@@ -127,12 +127,13 @@ Partial Public Class FrameSelectOptionDetail
     Private Sub ClearGroupBoxList(ByVal List As List(Of Object))
         Dim box As TOptionSelectGroupBox
         Dim i As Integer
-        ' Overflow tabs are removed only when the list holds more than six boxes. The keys must
-        ' match the names SetGroupBoxValue builds (parent tab name plus Ceiling(rows / 6)), so
-        ' they only match with 7 to 12 rows on the Etc and PowerBox tabs.
+        Dim Pages As New List(Of Control)
+        ' Overflow tabs exist only when the list holds more than six boxes. Each group of six
+        ' overflow boxes sits on its own panel and tab page, found through the first box's parents.
         If List.Count > 6 Then
-            Me.PageControlOptionSelect.Controls.RemoveByKey("TabPageEtc2")
-            Me.PageControlOptionSelect.Controls.RemoveByKey("TabPagePowerBox2")
+            For i = 6 To List.Count - 1 Step 6
+                Pages.Add(DirectCast(List(i), Control).Parent.Parent)
+            Next i
         End If
 
         For i = 0 To List.Count - 1
@@ -146,6 +147,11 @@ Partial Public Class FrameSelectOptionDetail
         Next i
         List.Clear()
 
+        For Each Page As Control In Pages
+            Me.PageControlOptionSelect.Controls.Remove(Page)
+            Page.Dispose()
+        Next
+
     End Sub
 
     Private Sub SetGroupBoxValue(ByVal Panel As Panel, ByVal List As List(Of Object))
@@ -154,27 +160,28 @@ Partial Public Class FrameSelectOptionDetail
         Dim SubPanel As New System.Windows.Forms.Panel
         For i = 0 To FQuery.DataTable.Rows.Count - 1
             ' The first six rows go on the original panel. Later rows go on an extra tab page and
-            ' panel that are created once per call.
+            ' panel created for each further group of six rows.
             If i < 6 Then
                 List.Add(CreateGroupBoxValue(i, List.Count, Panel))
             Else
                 If i Mod 6 = 0 Then
-                    ' The suffix is Ceiling(rows / 6), so 9 rows give "2". ClearGroupBoxList
-                    ' depends on this name.
-                    Flame.Name = Panel.Parent.Name + CStr(Math.Ceiling(FQuery.DataTable.Rows.Count / 6))
-                    Flame.Text = Panel.Parent.Text + CStr(Math.Ceiling(FQuery.DataTable.Rows.Count / 6))
+                    Flame = New System.Windows.Forms.TabPage
+                    SubPanel = New System.Windows.Forms.Panel
+                    ' The suffix is the group number, so rows 6 to 11 give "2".
+                    Flame.Name = Panel.Parent.Name + CStr(i \ 6 + 1)
+                    Flame.Text = Panel.Parent.Text + CStr(i \ 6 + 1)
                     Flame.UseVisualStyleBackColor = True
 
                     ' This relies on the parent tab page's TabIndex matching its position among
                     ' the tab pages, so the extra page lands just after it.
-                    PageControlOptionSelect.TabPages.Insert((Panel.Parent.TabIndex + 1), Flame)
+                    PageControlOptionSelect.TabPages.Insert((Panel.Parent.TabIndex + i \ 6), Flame)
 
                     SubPanel.Anchor = Windows.Forms.AnchorStyles.None
                     SubPanel.Width = Panel.Width
                     SubPanel.Height = Panel.Height
                     SubPanel.Left = Panel.Left
                     SubPanel.Top = Panel.Top
-                    SubPanel.Name = Panel.Name + CStr(Math.Ceiling(FQuery.DataTable.Rows.Count / 6))
+                    SubPanel.Name = Panel.Name + CStr(i \ 6 + 1)
 
                     Flame.Controls.Add(SubPanel)
                 End If
@@ -323,6 +330,7 @@ Partial Public Class FrameSelectOptionDetail
             FBackOuttabInterfaceQty = -1
             ComboBoxInterfaceChangeValue()
         Catch ex As Exception
+            MessageBox.Show(ex.Message, "UnitFrameSelectOptionDetail.vb: FrameSelectOptionDetail.ComboBoxInterfaceChange")
         Finally
             WakeUp(PanelInterface)
         End Try
