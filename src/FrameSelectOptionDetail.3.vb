@@ -440,8 +440,10 @@ Partial Public Class FrameSelectOptionDetail
             '選択されていたInterfaceQtyの数量を記録した後、選択を解除し 無効にする
             Dim InterfaceQty As TOptionSelectGroupBox = CType(Me.FInterfaceGroupBoxList(1), TOptionSelectGroupBox)
             ' The current quantity is saved before the box is zeroed, so selecting connector 16
-            ' again can restore it.
-            Me.FBackInterfaceQty = InterfaceQty.FComboBoxPriceNumber.SelectedIndex
+            ' again can restore it. A box that is already disabled keeps the earlier saved value.
+            If InterfaceQty.FComboBoxPriceNumber.Enabled Then
+                Me.FBackInterfaceQty = InterfaceQty.FComboBoxPriceNumber.SelectedIndex
+            End If
             InterfaceQty.FComboBoxPriceNumber.SelectedIndex = 0
             InterfaceQty.DefaultCheck = 0
             InterfaceQty.ChangeEnabled(False)
