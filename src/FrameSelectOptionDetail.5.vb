@@ -665,9 +665,8 @@ Partial Public Class FrameSelectOptionDetail
 
         Value = (ValueNode.InnerText = "1")
         If Value <> Me.CheckBoxBatteryFolder.Checked Then
-            Exit Sub
+            Me.CheckBoxBatteryFolder.Checked = Value
         End If
-        Me.CheckBoxBatteryFolder.Checked = Value
         Call CheckBoxBatteryFolderClick(Nothing, New EventArgs)
 
         ' The BackUpQty children are restored one by one, and any that is missing leaves its field
