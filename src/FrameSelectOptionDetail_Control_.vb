@@ -83,9 +83,11 @@ Partial Public Class FrameSelectOptionDetail
                 bef.Items.Add(i.ToString)
             Next i
 
-            ' If the default is out of range, the selection is left unchanged.
+            ' If the default is out of range, the first item (zero) is selected.
             If FDefaultCheck < bef.Items.Count And FDefaultCheck >= 0 Then
                 bef.SelectedIndex = FDefaultCheck
+            Else
+                bef.SelectedIndex = 0
             End If
             ' FQty starts at 0, so the first SubTotalCalc in CreateInside adds the whole default
             ' subtotal to AllPrice. A default of 2 at price 1500 adds 3000.
@@ -156,8 +158,10 @@ Partial Public Class FrameSelectOptionDetail
                             FOptionSelectGroupBox.Enabled = True
                             Exit For
                         ElseIf Me.Qty > 0 Then
-                            ' This sets only the other box's FQty. Its combo box, subtotal and
-                            ' AllPrice are not recalculated here.
+                            ' The other box's combo box is reset to zero and its subtotal and
+                            ' AllPrice are recalculated.
+                            FOptionSelectGroupBox.FComboBoxPriceNumber.SelectedIndex = 0
+                            FOptionSelectGroupBox.SubTotalCalc()
                             FOptionSelectGroupBox.Qty = 0
                             FOptionSelectGroupBox.Enabled = False
                             Exit For
