@@ -396,7 +396,7 @@ Partial Public Class FrameSelectOptionSeries
 
         FQuery.DatasetClear()
         FQuery.SQLClear()
-        FQuery.SQL = "SELECT msg_value FROM s_message WHERE msg_class = 'frame_select_option_series' AND msg_control=:CONTROL ORDER BY msg_cd"
+        FQuery.SQL = "SELECT msg_value FROM s_message WHERE msg_class = 'frame_select_option_series' AND msg_control=? ORDER BY msg_cd"
         FQuery.SetAdapter()
         FQuery.SetParam.SelectCommand.Parameters.Add("@msg_control", OleDb.OleDbType.VarChar).Value = "RadioGroupAmp[2]"
         FQuery.Open()
@@ -408,7 +408,7 @@ Partial Public Class FrameSelectOptionSeries
 
         FQuery.DatasetClear()
         FQuery.SQLClear()
-        FQuery.SQL = "SELECT msg_value FROM s_message WHERE msg_class = 'frame_select_option_series' AND msg_control=:CONTROL ORDER BY msg_cd"
+        FQuery.SQL = "SELECT msg_value FROM s_message WHERE msg_class = 'frame_select_option_series' AND msg_control=? ORDER BY msg_cd"
         FQuery.SetAdapter()
         FQuery.SetParam.SelectCommand.Parameters.Add("@msg_control", OleDb.OleDbType.VarChar).Value = "RadioGroupAmp[3]"
         FQuery.Open()
