@@ -73,7 +73,11 @@ Partial Public Class FrameSelectOptionSeries
 
             FileName = Utility.TUserLanguage.ImageDir() + MotorSeries.MotorImage
             If IO.File.Exists(FileName) Then
+                Dim OldImage As Drawing.Image = ImageMotor.Image
                 ImageMotor.Image = Drawing.Image.FromFile(FileName)
+                If OldImage IsNot Nothing Then
+                    OldImage.Dispose()
+                End If
             End If
 
             LabelFeature.Text = MotorSeries.MotorFeature
@@ -533,6 +537,8 @@ Partial Public Class FrameSelectOptionSeries
 
         If FCurrentSelectMotor.AmpPrice <> 0 Then
             StaticTextAmpPrice.Text = FMoneySymbol + Format(FCurrentSelectMotor.AmpPrice, "#,###")
+        Else
+            StaticTextAmpPrice.Text = ""
         End If
 
         ComboBoxAmpNumber.Items.Clear()
