@@ -396,6 +396,8 @@ Partial Public Class FrameSelectOptionSeries
 
         Catch e As Exception
             MessageBox.Show(e.Message, "UnitFrameSelectOptionSeries.vb: FrameSelectOptionSeries.CheckError2")
+            seOptionError = OptionChoice.TSelectOptionError.oeELSE
+            Return seOptionError
         Finally
 
         End Try
@@ -444,8 +446,17 @@ Partial Public Class FrameSelectOptionSeries
             End If
         End If
 
-        ' With several pairs, supply is checked before phase, both against row 0.
-        If AmpSupply <> OptionSupply Then
+        ' When any listed pair equals the chosen phase and supply, no power error is set below.
+        Dim PairFound As Boolean = False
+        For i2 = 0 To FQuery.DataTable.Rows.Count - 1
+            If Integer.Parse(CType(FQuery.DataTable.Rows(i2).Item(0), String)) = OptionPhase _
+            AndAlso Integer.Parse(CType(FQuery.DataTable.Rows(i2).Item(1), String)) = OptionSupply Then
+                PairFound = True
+            End If
+        Next i2
+
+        ' With several pairs and none matching, supply is checked before phase, both against row 0.
+        If Not PairFound AndAlso AmpSupply <> OptionSupply Then
             If AmpSupply = 1 Then
                 seOptionError = OptionChoice.TSelectOptionError.oe100V
             ElseIf AmpSupply = 2 Then
@@ -457,7 +468,7 @@ Partial Public Class FrameSelectOptionSeries
             End If
         End If
 
-        If AmpPhase <> OptionPhase Then
+        If Not PairFound AndAlso AmpPhase <> OptionPhase Then
             If AmpPhase = 1 Then
                 seOptionError = OptionChoice.TSelectOptionError.oeHaploid100V
             ElseIf AmpPhase = 2 Then
@@ -475,7 +486,7 @@ Partial Public Class FrameSelectOptionSeries
 
             AmpSupply = Integer.Parse(CType(FQuery.DataTable.Rows(i2).Item(1), String))
 
-            If AmpSupply <> OptionSupply Then
+            If Not PairFound AndAlso AmpSupply <> OptionSupply Then
                 If AmpSupply = 1 Then
                     seOptionError = OptionChoice.TSelectOptionError.oe100V
                 ElseIf AmpSupply = 2 Then
