@@ -162,10 +162,12 @@ Partial Public Class FrameSelectOptionSeries
 
         StaticTextMotorNumber.Text = FCurrentSelectMotor.Model
 
-        ' A zero price is not shown, and the box keeps its previous text.
+        ' A zero price is not shown, and the box is left empty.
         If (FCurrentSelectMotor.MotorPrice <> 0) Then
             ' "{0:#,##0}" gives whole numbers with grouping, e.g. 12345.6 shows as 12,346.
             StaticTextMotorPrice.Text = FMoneySymbol & TFormater.Output.FormatFloat("{0:#,##0}", FCurrentSelectMotor.MotorPrice)
+        Else
+            StaticTextMotorPrice.Text = ""
         End If
 
         StaticTextAmpFeature.Text = FCurrentSelectMotor.Amplifier
