@@ -334,11 +334,14 @@ Public Class InputData
                     ID = CInt(.DataTable.Rows(i)("tmv_cd"))
                     Caption = .DataTable.Rows(i)("tmv_name").ToString
                     Symbol = .DataTable.Rows(i)("tmv_symbol").ToString
-                    ' tmv_muv_cd and tmv_req_value must be non-null here; CInt of DBNull throws,
-                    ' and nothing in this method catches it, so the query is then left uncleared.
-                    MeasureID = CInt(.DataTable.Rows(i)("tmv_muv_cd"))
+                    ' A null unit code is looked up as 0, and a null tmv_req_value allows zero.
+                    If IsDBNull(.DataTable.Rows(i)("tmv_muv_cd")) Then
+                        MeasureID = 0
+                    Else
+                        MeasureID = CInt(.DataTable.Rows(i)("tmv_muv_cd"))
+                    End If
                     Measure = MeasureManager.GetMeasure(MeasureID)
-                    If CInt(.DataTable.Rows(i)("tmv_req_value")) = 1 Then
+                    If Not IsDBNull(.DataTable.Rows(i)("tmv_req_value")) AndAlso CInt(.DataTable.Rows(i)("tmv_req_value")) = 1 Then
                         AllowZero = False
                     Else
                         AllowZero = True
@@ -584,7 +587,7 @@ Public Class InputData
             Dim Result As TCalcInputData
             ' The clone starts with the default display unit and takes only the calculation value.
             Result = New TCalcInputData(FCaption, FFormula, FCalcMeasure, FMeasureManager)
-            Result.FValue = FValue
+            Result.SetValue(FValue)
 
             Return Result
         End Function
@@ -618,9 +621,9 @@ Public Class InputData
             Dim v As Double
             ' Unparseable text restores as 0.
             If Double.TryParse(Node.InnerText, v) Then
-                FValue = v
+                SetValue(v)
             Else
-                FValue = 0.0
+                SetValue(0.0)
             End If
 
             Dim ele As System.Xml.XmlElement
@@ -630,7 +633,7 @@ Public Class InputData
                 If Integer.TryParse(ele.GetAttribute(MEASURE_ID_KEY), sid) Then
                     ' Any exception here is ignored; the flag is set only if both steps succeed.
                     Try
-                        FDisplayValue = FMeasureManager.Convert(FCalcMeasure.ID, sid, FValue)
+                        FDisplayValue = FMeasureManager.Convert(FCalcMeasure.ID, FDisplayMeasure.ID, FValue)
                         SetDisplayMeasure(FMeasureManager.GetMeasure(sid))
                         ChangeMeasureFlag = True
                     Catch ex As Exception
