@@ -85,6 +85,9 @@ Public Class PhysicalConstant
             If Not Me.disposedValue Then
                 If disposing Then
                     FValueList.Clear()
+                    If FPhysicalConstant Is Me Then
+                        FPhysicalConstant = Nothing
+                    End If
                 End If
             End If
             Me.disposedValue = True
