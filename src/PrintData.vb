@@ -447,7 +447,7 @@ Public Class PrintData
 				ret.Header.Add("FrequencyResult", Utility.TFormater.Output().Format(Motor.MaxSpeedMax))
 				ret.Header.Add("FrequencyResultMeasure", StrList("GridMotorCalc[6,2]"))
 				If Motor.RatedSpeed <> 0 Then
-					ret.Header.Add("FrequencyPercentMin", Utility.TFormater.Output().Format(Motor.MinSpeedMin / Motor.MinSpeed * 100.0))
+					ret.Header.Add("FrequencyPercentMin", If(Motor.MinSpeed <> 0, Utility.TFormater.Output().Format(Motor.MinSpeedMin / Motor.MinSpeed * 100.0), "0"))
 					ret.Header.Add("FrequencyPercent", Utility.TFormater.Output().Format(Motor.MaxSpeedMax / Motor.RatedSpeed * 100.0))
 				Else
 					' This branch adds only "FrequencyPercent". "FrequencyPercentMin" is
