@@ -92,7 +92,7 @@ Public Class TADOQuery
       MsgBox(ex.Message)
     Finally
       ' The adapter is disposed after each fill, so call SetAdapter again before the next Open.
-      _adapter.Dispose()
+      If Not IsNothing(_adapter) Then _adapter.Dispose()
       _con.Close()
     End Try
   End Sub
