@@ -95,6 +95,7 @@ Public Class TDisplayCondition
         Other.RunningTorque = FRunningTorque
         Other.Inertia = FInertia
         Other.ALL = FALL
+        Other.IsBrushless = FIsBrushless
     End Sub
 
     ''' <summary>
