@@ -150,19 +150,19 @@ Public Class TFormChangeDirectory
         DirPARTdataManager = TextBoxDirPARTdataManager.Text
 
         'DirSaveFileの末尾にディレクトリセパレータがない場合は付加して置く
-        If (DirSaveFile(DirSaveFile.Length - 1) <> System.IO.Path.DirectorySeparatorChar) Then
+        If (DirSaveFile.Length > 0 AndAlso DirSaveFile(DirSaveFile.Length - 1) <> System.IO.Path.DirectorySeparatorChar) Then
             ' Paths are stored with a trailing separator so file names can be appended directly,
             ' e.g. "C:\Data" becomes "C:\Data\"; one already ending in "\" is kept as is.
             DirSaveFile = DirSaveFile & System.IO.Path.DirectorySeparatorChar
         End If
 
         'DirUserFactorFileの末尾にディレクトリセパレータがない場合は付加して置く
-        If (DirUserFactorFile(DirUserFactorFile.Length - 1) <> System.IO.Path.DirectorySeparatorChar) Then
+        If (DirUserFactorFile.Length > 0 AndAlso DirUserFactorFile(DirUserFactorFile.Length - 1) <> System.IO.Path.DirectorySeparatorChar) Then
             DirUserFactorFile = DirUserFactorFile & System.IO.Path.DirectorySeparatorChar
         End If
 
         'DirUserFactorImageの末尾にディレクトリセパレータがない場合は付加して置く
-        If (DirUserFactorImage(DirUserFactorImage.Length - 1) <> System.IO.Path.DirectorySeparatorChar) Then
+        If (DirUserFactorImage.Length > 0 AndAlso DirUserFactorImage(DirUserFactorImage.Length - 1) <> System.IO.Path.DirectorySeparatorChar) Then
             DirUserFactorImage = DirUserFactorImage & System.IO.Path.DirectorySeparatorChar
         End If
 
