@@ -714,14 +714,19 @@ Partial Public Class TFormCommitMotorPrintMenu
         'チャートの印刷及びファイルへの書き込み記述
         DefaultViewChartSpeed = New Bitmap(FChartSpeed.Width, FChartSpeed.Height)
         DefaultViewChartTorque = New Bitmap(FChartTorque.Width, FChartTorque.Height)
-        FChartSpeed.DrawToBitmap(DefaultViewChartSpeed, New Rectangle(0, 0, FChartSpeed.Width, FChartSpeed.Height))
-        FChartTorque.DrawToBitmap(DefaultViewChartTorque, New Rectangle(0, 0, FChartTorque.Width, FChartTorque.Height))
-        ' ファイル貼り付け用Temp時生成
-        TempFileChartSpeed = Path.Combine(TSpecialFolder.GetTemporaryDir, "Renbebex_ChartSpeed.png")
-        TempFileChartTorque = Path.Combine(TSpecialFolder.GetTemporaryDir, "Renbebex_ChartTorque.png")
+        Try
+            FChartSpeed.DrawToBitmap(DefaultViewChartSpeed, New Rectangle(0, 0, FChartSpeed.Width, FChartSpeed.Height))
+            FChartTorque.DrawToBitmap(DefaultViewChartTorque, New Rectangle(0, 0, FChartTorque.Width, FChartTorque.Height))
+            ' ファイル貼り付け用Temp時生成
+            TempFileChartSpeed = Path.Combine(TSpecialFolder.GetTemporaryDir, "Renbebex_ChartSpeed.png")
+            TempFileChartTorque = Path.Combine(TSpecialFolder.GetTemporaryDir, "Renbebex_ChartTorque.png")
 
-        DefaultViewChartSpeed.Save(TempFileChartSpeed, Imaging.ImageFormat.Png)
-        DefaultViewChartTorque.Save(TempFileChartTorque, Imaging.ImageFormat.Png)
+            DefaultViewChartSpeed.Save(TempFileChartSpeed, Imaging.ImageFormat.Png)
+            DefaultViewChartTorque.Save(TempFileChartTorque, Imaging.ImageFormat.Png)
+        Finally
+            DefaultViewChartSpeed.Dispose()
+            DefaultViewChartTorque.Dispose()
+        End Try
 
         'レポートパラメータにTempからのチャート表示場所を格納
         listReportParameter.Add(New Microsoft.Reporting.WinForms.ReportParameter("LRImageChartSpeed", "file:///" + Replace(TempFileChartSpeed, "\", "/")))
@@ -850,14 +855,19 @@ Partial Public Class TFormCommitMotorPrintMenu
         'チャートの印刷及びファイルへの書き込み記述
         DefaultViewChartSpeed = New Bitmap(FChartSpeed.Width, FChartSpeed.Height)
         DefaultViewChartTorque = New Bitmap(FChartTorque.Width, FChartTorque.Height)
-        FChartSpeed.DrawToBitmap(DefaultViewChartSpeed, New Rectangle(0, 0, FChartSpeed.Width, FChartSpeed.Height))
-        FChartTorque.DrawToBitmap(DefaultViewChartTorque, New Rectangle(0, 0, FChartTorque.Width, FChartTorque.Height))
-        ' ファイル貼り付け用Temp時生成
-        TempFileChartSpeed = Path.Combine(TSpecialFolder.GetTemporaryDir, "Renbebex_ChartSpeed.png")
-        TempFileChartTorque = Path.Combine(TSpecialFolder.GetTemporaryDir, "Renbebex_ChartTorque.png")
+        Try
+            FChartSpeed.DrawToBitmap(DefaultViewChartSpeed, New Rectangle(0, 0, FChartSpeed.Width, FChartSpeed.Height))
+            FChartTorque.DrawToBitmap(DefaultViewChartTorque, New Rectangle(0, 0, FChartTorque.Width, FChartTorque.Height))
+            ' ファイル貼り付け用Temp時生成
+            TempFileChartSpeed = Path.Combine(TSpecialFolder.GetTemporaryDir, "Renbebex_ChartSpeed.png")
+            TempFileChartTorque = Path.Combine(TSpecialFolder.GetTemporaryDir, "Renbebex_ChartTorque.png")
 
-        DefaultViewChartSpeed.Save(TempFileChartSpeed, Imaging.ImageFormat.Png)
-        DefaultViewChartTorque.Save(TempFileChartTorque, Imaging.ImageFormat.Png)
+            DefaultViewChartSpeed.Save(TempFileChartSpeed, Imaging.ImageFormat.Png)
+            DefaultViewChartTorque.Save(TempFileChartTorque, Imaging.ImageFormat.Png)
+        Finally
+            DefaultViewChartSpeed.Dispose()
+            DefaultViewChartTorque.Dispose()
+        End Try
 
         'レポートパラメータにTempからのチャート表示場所を格納
         listReportParameter.Add(New Microsoft.Reporting.WinForms.ReportParameter("LRImageChartSpeed", "file:///" + Replace(TempFileChartSpeed, "\", "/")))
