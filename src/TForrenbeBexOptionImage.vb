@@ -6,6 +6,10 @@ Public Class TForrenbeBexOptionImage
     End Sub
 
     Private Sub TForrenbeBexOptionImage_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+        If ImageConnect.Image IsNot Nothing Then
+            ImageConnect.Image.Dispose()
+            ImageConnect.Image = Nothing
+        End If
         Me.Dispose()
     End Sub
 
