@@ -46,7 +46,7 @@ Partial Public Class TFrameChoiceMotor
         End Try
 
         MemoFunctionFeatue.Text = MotorFunction.Feature
-        ListBoxMotorSeries.SelectedIndex = 0
+        If ListBoxMotorSeries.Items.Count <> 0 Then ListBoxMotorSeries.SelectedIndex = 0
         ' Setting SelectedIndex does not raise Click, so the series handler is called explicitly
         ' to fill the combos and motor list.
         ListBoxMotorSeriesClick(Sender)
@@ -124,7 +124,13 @@ Partial Public Class TFrameChoiceMotor
 
             FImageFileName = Utility.TUserLanguage.ImageDir() & MotorSeries.MotorImage
             ' The previous image stays when the file is missing.
-            If IO.File.Exists(FImageFileName) Then ImageMotor.Image = System.Drawing.Image.FromFile(FImageFileName)
+            If IO.File.Exists(FImageFileName) Then
+                Dim OldImage As System.Drawing.Image = ImageMotor.Image
+                Using ImageFile As System.Drawing.Image = System.Drawing.Image.FromFile(FImageFileName)
+                    ImageMotor.Image = New System.Drawing.Bitmap(ImageFile)
+                End Using
+                If OldImage IsNot Nothing Then OldImage.Dispose()
+            End If
 
             MemoFeature.Text = MotorSeries.MotorFeature
             Utility.TUtility.ClearList(FMotorList)
