@@ -333,6 +333,7 @@ Partial Public Class TFrameChoiceMotor
             WorkFormMotorDetail.ShowDialog()
         End If
         If Not WorkFormMotorDetail Is Nothing Then
+            WorkFormMotorDetail.Dispose()
             WorkFormMotorDetail = Nothing
         End If
     End Sub
@@ -433,6 +434,7 @@ Partial Public Class TFrameChoiceMotor
 
         Finally
             SqlState.Clear()
+            ParametersList.Clear()
         End Try
 
     End Sub
