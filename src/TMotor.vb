@@ -59,12 +59,10 @@ Public Class TMotor
     End Sub
 
     ''' <summary>
-    ''' FWithPowerCable is Shared, so every TMotor instance reads and writes one single value
-    ''' through WithPowerCable. Setting it on one motor changes it for all of them. That is why
-    ''' Assign has nothing to copy for it, and why GetMotorList leaves whatever the last brushless
-    ''' row decided.
+    ''' FWithPowerCable belongs to each TMotor instance, so every motor keeps the cable state that
+    ''' GetMotorList decided for its own row. Assign copies the reference from the source motor.
     ''' </summary>
-    Private Shared FWithPowerCable As TWithPowerCable
+    Private FWithPowerCable As TWithPowerCable
     ''' <summary>
     ''' ケーブル付モータのパワーケーブル情報
     ''' </summary>
@@ -2164,6 +2162,7 @@ Public Class TMotor
             ' Any later Add or change through either motor is seen by both.
             Me.FBrushless = Motor.Brushless
             Me.FIsWithCable = Motor.IsWithCable
+            Me.FWithPowerCable = Motor.WithPowerCable
         End If
     End Sub
 
@@ -2423,12 +2422,12 @@ Public Class TMotor
                     Double.Parse(CStr(.Item("msv_s_ratedtorque"))) * _
                     Double.Parse(CStr(.Item("msv_m_warningtorquedef")))
 
-                '瞬時最大トルク上限実行(SQL : msv_s_ratedtorque,msv_m_warningtorquelow)
+                '瞬時最大トルク上限実行(SQL : msv_s_ratedtorque,msv_m_warningtorquehigh)
                 If Columns.Contains("msv_s_ratedtorque") And _
-                    Columns.Contains("msv_m_warningtorquelow") Then
+                    Columns.Contains("msv_m_warningtorquehigh") Then
                     Motor.FWarningTorqueHighEffective = _
                         Double.Parse(CStr(.Item("msv_s_ratedtorque"))) * _
-                        Double.Parse(CStr(.Item("msv_m_warningtorquelow")))
+                        Double.Parse(CStr(.Item("msv_m_warningtorquehigh")))
                 End If
 
                 '瞬時最大トルク警告最小値(SQL : msv_s_ratedtorque,msv_m_warningtorquelow)
@@ -2561,9 +2560,9 @@ Public Class TMotor
             If Columns.Contains("t1") Or Columns.Contains("t8") Or Columns.Contains("t9") Or Columns.Contains("t2") Then
                 Motor.IsBrushless = True
 
-                If Not IsDBNull(row("msv_mswc")) And CInt(row("msv_mswc")) = 1 Then
-                    ' Because WithPowerCable is shared, creating one here or clearing it below
-                    ' acts on every motor. After the loop it reflects only the last brushless row.
+                If Not IsDBNull(row("msv_mswc")) AndAlso CInt(row("msv_mswc")) = 1 Then
+                    ' WithPowerCable belongs to this motor, so creating one here or clearing it
+                    ' below acts on this row's motor only.
                     Motor.WithPowerCable = New TMotor.TWithPowerCable
                 Else
                     ' When the cable flag is not 1, IsWithCable is forced False for this motor.
@@ -2698,7 +2697,7 @@ Public Class TMotor
 #Region "ケーブル付モータ"
     ''' <summary>
     ''' Holds only a Checked flag, which is False when created. Instances are reached through the
-    ''' shared WithPowerCable of TMotor.
+    ''' WithPowerCable property of each TMotor.
     ''' </summary>
     Public Class TWithPowerCable
         Implements IDisposable
