@@ -288,7 +288,7 @@ Friend Class TMotorGrid
 		If Me.CurrentCell Is Nothing Then Exit Sub
 
 		' One pixel per column is reserved before the minimum widths are subtracted.
-		zw = Me.CurrentCell.Size.Width - Me.ColumnCount * 1
+		zw = Me.ClientSize.Width - Me.ColumnCount * 1
 		RateSum = 0
 		For i = 0 To UBound(FColWidthRate)
 			If FColWidthRate(i) = 0 Then
@@ -494,8 +494,12 @@ Handles Me.CellPainting
 		bsb = FillBrush
 
 		If FHighlightRow <> -1 And FHighlightRow = ARow Then
+			bsb.Dispose()
 			FillBrush = New SolidBrush(eGridPaint.CellStyle.SelectionBackColor)
+			bsb = FillBrush
+			FG.Dispose()
 			FG = New SolidBrush(eGridPaint.CellStyle.SelectionForeColor)
+			FG.Dispose()
 			FG = Brushes.White
 		End If
 
@@ -503,6 +507,10 @@ Handles Me.CellPainting
 		' Motor-name cells are drawn as buttons and skip the rest of this method.
 		If ACol = 0 And ARow > 1 Then
                DrawCellBtn(ACol, ARow, (FBtnDown And (FBtnRow = ARow)), eGridPaint.CellBounds)
+               SF.Dispose()
+               ItemBrush.Dispose()
+               FillBrush.Dispose()
+               If FG IsNot Brushes.White Then FG.Dispose()
                Return
            Else
                ' 架台選択の製品情報
@@ -770,6 +778,10 @@ Handles Me.CellPainting
            PaintParts = eGridPaint.PaintParts And Not DataGridViewPaintParts.Background And Not DataGridViewPaintParts.SelectionBackground
            eGridPaint.Paint(eGridPaint.ClipBounds, PaintParts)
            eGridPaint.Handled = True
+           SF.Dispose()
+           ItemBrush.Dispose()
+           FillBrush.Dispose()
+           If FG IsNot Brushes.White Then FG.Dispose()
 
        End Sub
 
@@ -838,6 +850,8 @@ Handles Me.CellPainting
            SF.Trimming = StringTrimming.Character
            Bmpbuf = New Bitmap(Me.Width, Me.Height)
            G1 = Graphics.FromImage(Bmpbuf)
+           G1.Dispose()
+           Bmpbuf.Dispose()
 
            eGridPaint.Graphics.DrawString(DefaultText, Me.DefaultCellStyle.Font, ButtonBrush, eGridPaint.CellBounds, SF)
            eGridPaint.Handled = True
