@@ -9,6 +9,7 @@ Public Module UnitChartDraw
     Private FDriverPatternPointList As TChartPointList
     Private FXTitle, FYTitle As String
     Private FCalcID, FViewID As Integer
+    Private FTitleFonts As New List(Of Drawing.Font)
 
     Public Sub SetPointList(ChartPointList As TChartPointList)
         FDriverPatternPointList = ChartPointList
@@ -143,6 +144,7 @@ Public Module UnitChartDraw
         End If
 
         Dim FontName As String = Utility.TUserLanguage.FontName
+        Dim OldFonts As Drawing.Font() = {ChartSpeed.ChartAreas(0).AxisX.TitleFont, ChartSpeed.ChartAreas(0).AxisY.TitleFont, ChartSpeed.Titles(0).Font}
 
         ChartSpeed.ChartAreas(0).AxisX.TitleFont = _
         New Drawing.Font(FontName, _
@@ -151,17 +153,18 @@ Public Module UnitChartDraw
                          Drawing.GraphicsUnit.Point, _
                          Utility.TUserLanguage.FontCharset)
 
-        ChartSpeed.ChartAreas(0).AxisY.TitleFont = _
-        New Drawing.Font(FontName, _
-                         Utility.TUserLanguage.FontSize, _
-                         Drawing.FontStyle.Regular, _
-                         Drawing.GraphicsUnit.Point, _
-                         Utility.TUserLanguage.FontCharset)
         ' English Y titles are drawn one point smaller than the other titles.
         If Utility.TUserLanguage.UserLanguageType = Utility.TUserLanguage.TUserLanguageType.ultEnglish Then
             ChartSpeed.ChartAreas(0).AxisY.TitleFont = _
             New Drawing.Font(FontName, _
                              Utility.TUserLanguage.FontSize - 1, _
+                             Drawing.FontStyle.Regular, _
+                             Drawing.GraphicsUnit.Point, _
+                             Utility.TUserLanguage.FontCharset)
+        Else
+            ChartSpeed.ChartAreas(0).AxisY.TitleFont = _
+            New Drawing.Font(FontName, _
+                             Utility.TUserLanguage.FontSize, _
                              Drawing.FontStyle.Regular, _
                              Drawing.GraphicsUnit.Point, _
                              Utility.TUserLanguage.FontCharset)
@@ -173,6 +176,12 @@ Public Module UnitChartDraw
                          Drawing.FontStyle.Regular, _
                          Drawing.GraphicsUnit.Point, _
                          Utility.TUserLanguage.FontCharset)
+
+        ' Only fonts made here are disposed; a chart's own starting fonts are left alone.
+        For Each OldFont As Drawing.Font In OldFonts
+            If FTitleFonts.Remove(OldFont) Then OldFont.Dispose()
+        Next
+        FTitleFonts.AddRange({ChartSpeed.ChartAreas(0).AxisX.TitleFont, ChartSpeed.ChartAreas(0).AxisY.TitleFont, ChartSpeed.Titles(0).Font})
     End Sub
 
 End Module
