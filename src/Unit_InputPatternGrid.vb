@@ -625,7 +625,7 @@ Public Class InputPatternSpeedGrid
             ' positive; a row with interval 0 ends the cascade and later rows keep their
             ' positions. Example: intervals 1, 1, 0, 1 and a change in row 0 recompute rows 0 and
             ' 1 only. Recursion depth grows with the rows recomputed.
-            If Row < Me.GetRowCount - 1 And Me.GetCellData(Row + 1, IDX_TIME_INTERVAL).RealValue > 0 Then
+            If Row < Me.GetRowCount - 1 AndAlso Me.GetCellData(Row + 1, IDX_TIME_INTERVAL).RealValue > 0 Then
                 Me.ChangePosition(Row + 1)
             End If
         End Sub
@@ -724,7 +724,7 @@ Public Class InputPatternSpeedGrid
             Me.GetCellData(Row, IDX_POSITION).RealValue = Position
             ' Same forward cascade as the Straight grid: it stops at the first following row whose
             ' time interval is 0.
-            If Row < Me.GetRowCount - 1 And Me.GetCellData(Row + 1, IDX_TIME_INTERVAL).RealValue > 0 Then
+            If Row < Me.GetRowCount - 1 AndAlso Me.GetCellData(Row + 1, IDX_TIME_INTERVAL).RealValue > 0 Then
                 Me.ChangePosition(Row + 1)
             End If
         End Sub
