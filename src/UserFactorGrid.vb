@@ -199,12 +199,12 @@ Public Class TInputDataGird
                             Case 1
                                 ' Columns 1 and 2 of calculated rows get a silver background,
                                 ' which sets them apart from editable rows.
-                                BackBrush = New SolidBrush(Color.Silver)
+                                BackBrush = Brushes.Silver
                                 MeasureName = Utility.TFormater.Output.Format(CalcInputData.DisplayValue)
                                 sf.LineAlignment = StringAlignment.Center
                                 sf.Alignment = StringAlignment.Far
                             Case 2
-                                BackBrush = New SolidBrush(Color.Silver)
+                                BackBrush = Brushes.Silver
                                 Measure = CalcInputData.DisplayMeasure
                                 If IsNothing(Measure) Then
                                     MeasureName = ""
@@ -296,7 +296,7 @@ DrawString:
         'コンボボックス表示
         SetComboBoxPosition(ColumnIndex, RowIndex)
         FComboBox.DataSource = Nothing
-        FComboBox.DropDownStyle = ComboBoxStyle.DropDownList
+        FComboBox.DropDownStyle = ComboBoxStyle.DropDown
         If TypeOf GetCurrentInputData(RowIndex) Is TInputData Then
             Dim CurrentData As TInputData = CType(GetCurrentInputData(RowIndex), TInputData)
             Dim Measure As TMeasure = CurrentData.DisplayMeasure
@@ -322,6 +322,7 @@ DrawString:
             FComboBoxRow = RowIndex
             FComboBox.Visible = True
             ' The current value is shown as the starting text of the list.
+            FComboBox.SelectedIndex = -1
             FComboBox.Text = CurrentData.DisplayValue.ToString
             FComboBox.Select()
         End If
@@ -716,6 +717,7 @@ DrawString:
             Factor.CalcInputData()
 
         Catch et As System.Exception
+            MessageBox.Show(et.Message, "UserFactorGrid.vb: TInputDataGird.SetFactor")
         Finally
             Me.Refresh()
             ' This processes pending messages so the new rows are painted at once.
