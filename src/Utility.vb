@@ -521,7 +521,7 @@ L0:
       End Function
       Function StrToFloatDef(S As String, Default_ As Double) As Double
         Dim _S As Double
-        If Double.TryParse(S, _S) Then
+        If Double.TryParse(S, System.Globalization.NumberStyles.Float Or System.Globalization.NumberStyles.AllowThousands, FSettings, _S) Then
           StrToFloatDef = Double.Parse(S, FSettings)
         Else
           StrToFloatDef = Default_
@@ -1023,6 +1023,7 @@ L0:
       Dim pageImage As System.Drawing.Image = System.Drawing.Image.FromStream(
             m_streams(m_currentPageIndex))
       ev.Graphics.DrawImage(pageImage, ev.PageBounds)
+      pageImage.Dispose()
 
       m_currentPageIndex += 1
       ' Each event draws one page stretched to the page bounds; HasMorePages stays True until
