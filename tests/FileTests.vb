@@ -42,9 +42,9 @@ Public Class FileTests
     End Function
 
     ''' <summary>A project with a chain (ball screw, table of 25 kg), a speed pattern, judged motors, a committed
-    ''' motor, a cable length, a comment and a print header goes to the file through File > Save; File > New
-    ''' empties it; LoadFromXML (File > Open and the command line's path) brings it all back and judges the saved
-    ''' motors again.</summary>
+    ''' motor, a cable length, a comment and a print header goes to the file through File > Save;
+    ''' File > New empties it; LoadFromXML (File > Open and the command line's path) brings it all back and judges the
+    ''' saved motors again.</summary>
     <Fact>
     Public Sub SaveNewAndOpenBringTheProjectBack()
         Dim Frame = CType(Member(P.Main, "FFrameChoiceMotor"), TFrameChoiceMotor)
@@ -100,7 +100,8 @@ Public Class FileTests
 
     ''' <summary>CheckVersion's steps: equal versions pass without a message; NumCheck compares the first
     ''' dot-separated part and hands the rest on, so a major and then a minor difference are caught in turn; a part
-    ''' that is not a number is not compared. Every refusal and question has its text, the element's name put in.</summary>
+    ''' that is not a number is not compared, and a last part of two digits is compared whole. Every refusal and
+    ''' question has its text, the element's name put in.</summary>
     <Fact>
     Public Sub VersionCheckComparesPartByPartAndHasItsMessages()
         Assert.True(P.Main.CheckAppVersion(Utility.TApplicationVersionInfo.Get_.StringVersion, "ConfigFile"))
@@ -110,6 +111,7 @@ Public Class FileTests
         Assert.True(NumCheck("3.1.0.0", "3.2.0.0"))
         Assert.Equal({"1.0.0", "2.0.0"}, {Member(P.Main, "FBase"), Member(P.Main, "FChk")})
         Assert.False(NumCheck("1.0.0", "2.0.0"))
+        Assert.False(NumCheck("10", "9"))
         Assert.True(NumCheck("x.1", "y.2"))
         For Each Key In {"ConfigFile_Application", "ConfigFile_Mdb", "UserFactorFile_Application", "UserFactorFile_Mdb"}
             For N = 1 To 3

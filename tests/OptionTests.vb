@@ -122,6 +122,16 @@ Public Class OptionTests
         Detail.CheckBoxBatteryFolder.Checked = False
         Assert.Equal("ELK-E", Box(Detail.PanelCable, 0).PartsName)
         Assert.Equal("$101,500", Detail.PanelAllPrice.Text)
+        ' The project keeps that choice: File > Save, File > New, then the saved file's load.
+        Dim FileName = IO.Path.Combine(IO.Path.GetTempPath(), "elvira-battery-box.pmb")
+        SetMember(P.Main, "FConfigFileName", FileName)
+        Run(P.Main, "ActionMenuFileSaveExecute", Nothing, EventArgs.Empty)
+        Run(P.Main, "ActionMenuFileCreateExecute", Nothing, EventArgs.Empty)
+        CType(Member(P.Main, "FXMLDocument"), Xml.XmlDocument).Load(FileName)
+        IO.File.Delete(FileName)
+        Assert.True(CBool(Run(P.Main, "LoadFromXML")))
+        Assert.False(Detail.CheckBoxBatteryFolder.Checked)
+        Assert.Equal("$101,500", Detail.PanelAllPrice.Text)
         Pick(Detail.ComboBoxCableConector, 0)
         Assert.Equal("$112,000", Detail.PanelAllPrice.Text)
     End Sub
