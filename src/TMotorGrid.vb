@@ -498,8 +498,6 @@ Handles Me.CellPainting
 			FillBrush = New SolidBrush(eGridPaint.CellStyle.SelectionBackColor)
 			bsb = FillBrush
 			FG.Dispose()
-			FG = New SolidBrush(eGridPaint.CellStyle.SelectionForeColor)
-			FG.Dispose()
 			FG = Brushes.White
 		End If
 
@@ -820,11 +818,9 @@ Handles Me.CellPainting
 
            Dim BclientBrush As SolidBrush
            Dim BphotoBrush As Brush
-           Dim Bmpbuf As Bitmap
            Dim lpBrush As Brush
            Dim ButtonColor As Color
            Dim ButtonBrush As Brush
-           Dim G1 As Graphics
            Dim DefaultText As String
 
 
@@ -848,10 +844,6 @@ Handles Me.CellPainting
            SF.LineAlignment = StringAlignment.Center
            SF.Alignment = StringAlignment.Center
            SF.Trimming = StringTrimming.Character
-           Bmpbuf = New Bitmap(Me.Width, Me.Height)
-           G1 = Graphics.FromImage(Bmpbuf)
-           G1.Dispose()
-           Bmpbuf.Dispose()
 
            eGridPaint.Graphics.DrawString(DefaultText, Me.DefaultCellStyle.Font, ButtonBrush, eGridPaint.CellBounds, SF)
            eGridPaint.Handled = True
