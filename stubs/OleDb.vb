@@ -1,8 +1,7 @@
 ' Stand-in for the Jet OLE DB provider (System.Data.OleDb, "Microsoft.Jet.OLEDB.4.0"): only the members the
 ' program calls. The Data Source of the connection string is opened as an SQLite file through Mono.Data.Sqlite;
 ' Jet's other options are left alone. Jet habits the given SQL relies on are kept: parameters bind by
-' position whatever their names, named markers (:NAME) are positional too, and a bare name that matches no
-' column is a parameter.
+' position whatever their names, and a bare name that matches no column is a parameter.
 Imports System.Text.RegularExpressions
 Imports Mono.Data.Sqlite
 
@@ -81,8 +80,6 @@ Namespace Global.System.Data.OleDb
 
   Public Class OleDbDataAdapter
     Implements IDisposable
-    ' A quoted literal (kept as it is) or a named marker (bound by position, like ?).
-    Private Const MARKERS As String = "'[^']*'|[:@$][A-Za-z_]\w*"
 
     Public Property SelectCommand As OleDbCommand
 
@@ -95,7 +92,7 @@ Namespace Global.System.Data.OleDb
       Dim WasClosed As Boolean = Con.State = ConnectionState.Closed
       If WasClosed Then Con.Open()
       Try
-        Dim Sql As String = Regex.Replace(SelectCommand.CommandText, MARKERS, Function(m) If(m.Value.StartsWith("'"), m.Value, "?"))
+        Dim Sql As String = SelectCommand.CommandText
         Do
           Try
             Using Cmd As New SqliteCommand(Sql, Con.Sqlite), Adapter As New SqliteDataAdapter(Cmd)
