@@ -220,7 +220,6 @@ Partial Public Class FrameSelectOptionDetail
         Box.Anchor = Me.GroupBoxPriceBox.Anchor
 
         With FQuery.DataTable
-            i = Count
             i = DataRow
 
             Box.ID = .Rows(i).Item("cd").ToString()

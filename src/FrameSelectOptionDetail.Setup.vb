@@ -184,11 +184,11 @@ Partial Class FrameSelectOptionDetail
             FQuery.Open()
 
             ''バッテリーフォルダ名の設定
-            FBatteryFolder.ID = CType(CInt(FQuery.DataTable.Rows(0).Item("cd")), Integer)
-            FBatteryFolder.Name = CType(FQuery.DataTable.Rows(0).Item("name").ToString, String)
-            FBatteryFolder.Alert = CType(FQuery.DataTable.Rows(0).Item("alert").ToString, String)
-            FBatteryFolder.AlertColor = CType(StrToColor(FQuery.DataTable.Rows(0).Item("alert_color").ToString), Color)
-            FBatteryFolder.DefaultCheck = CType(CBool(FQuery.DataTable.Rows(0).Item("default_check")), Boolean)
+            FBatteryFolder.ID = CInt(FQuery.DataTable.Rows(0).Item("cd"))
+            FBatteryFolder.Name = FQuery.DataTable.Rows(0).Item("name").ToString
+            FBatteryFolder.Alert = FQuery.DataTable.Rows(0).Item("alert").ToString
+            FBatteryFolder.AlertColor = StrToColor(FQuery.DataTable.Rows(0).Item("alert_color").ToString)
+            FBatteryFolder.DefaultCheck = CBool(FQuery.DataTable.Rows(0).Item("default_check"))
             If FBatteryFolder.DefaultCheck = False Then
                 If CType(FQuery.DataTable.Rows(0).Item("default_check"), Integer) = 1 Then
                     FBatteryFolder.DefaultCheck = True
@@ -353,7 +353,7 @@ Partial Class FrameSelectOptionDetail
         For i = 0 To FQuery.DataTable.Rows.Count - 1
             OSVal = New TOptionSelectValue
             OSVal.ID = CType(FQuery.DataTable.Rows(i).Item("cd"), Integer)
-            OSVal.Name = CType(FQuery.DataTable.Rows(i).Item("name").ToString, String)
+            OSVal.Name = FQuery.DataTable.Rows(i).Item("name").ToString
             CBox.Items.Add(New DictionaryEntry(OSVal.Name, OSVal))
         Next
         CBox.DisplayMember = "Key"
