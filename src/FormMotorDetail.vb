@@ -727,7 +727,6 @@ Public Class FormMotorDetail
         ''' from covering it.
         ''' </summary>
         Public Sub GridMotorBaseDrawCell(sender As Object, e As DataGridViewCellPaintingEventArgs)
-            Dim foreBrush As Brush = New SolidBrush(e.CellStyle.ForeColor)
             Dim startColor As Color = Color.WhiteSmoke
             Dim endColor As Color = Color.LightGray
             Dim brushG As Drawing2D.LinearGradientBrush
@@ -754,7 +753,6 @@ Public Class FormMotorDetail
             '通常の描画処理（罫線・境界等）を済ます
             e.Paint(e.ClipBounds, PaintParts)
 
-            foreBrush.Dispose()
             brushG.Dispose()
             brushC.Dispose()
             sf.Dispose()
@@ -840,7 +838,6 @@ Public Class FormMotorDetail
             Dim PaintParts As DataGridViewPaintParts
             Dim s As String
 
-            Dim Brush0 = New SolidBrush(e.CellStyle.BackColor)
             Dim sf As StringFormat = New StringFormat()
             sf.LineAlignment = StringAlignment.Center
             sf.Alignment = StringAlignment.Center
@@ -913,7 +910,6 @@ Public Class FormMotorDetail
 
             brushG.Dispose()
             brushC.Dispose()
-            Brush0.Dispose()
             sf.Dispose()
             e.Handled = True
         End Sub

@@ -631,9 +631,8 @@ Public Class InputData
             If Not IsNothing(ele) Then
                 Dim sid As Integer
                 If Integer.TryParse(ele.GetAttribute(MEASURE_ID_KEY), sid) Then
-                    ' Any exception here is ignored; the flag is set only if both steps succeed.
+                    ' Any exception here is ignored; the flag is set only if the unit change succeeds.
                     Try
-                        FDisplayValue = FMeasureManager.Convert(FCalcMeasure.ID, FDisplayMeasure.ID, FValue)
                         SetDisplayMeasure(FMeasureManager.GetMeasure(sid))
                         ChangeMeasureFlag = True
                     Catch ex As Exception
