@@ -368,9 +368,8 @@ Public Class FormUserFactor
         '------------------------------------------------------------------------------
         '初期位置をEditイメージファイル名に場所にセットする。
         OpenDialogImageFile.FileName           = Edit.Text
-        ' An empty text box makes GetDirectoryName throw, so the dialog does not open until a path
-        ' is present.
-        OpenDialogImageFile.InitialDirectory   = IO.Path.GetDirectoryName(Edit.Text)
+        ' GetDirectoryName throws on an empty text box, so the folder is then left as it was.
+        If Edit.Text <> "" Then OpenDialogImageFile.InitialDirectory   = IO.Path.GetDirectoryName(Edit.Text)
         '------------------------------------------------------------------------------
         '画像ファイル選択ダイアログを開いて[ OK ]を選択し選択されたファイルをセットする。
         If OpenDialogImageFile.ShowDialog = Windows.Forms.DialogResult.OK Then

@@ -44,6 +44,9 @@ Public Class FrameChoiceFactor
 
     '左ボタン
     Private FLeftMouseDown As Boolean
+    ' The disabled chain grid's MouseDown handler, kept so that RemoveHandler finds it: the function
+    ' needs a relaxed conversion, and an AddressOf of its own makes a new delegate each time.
+    Private FDisableGridMouseDown As MouseEventHandler = AddressOf Me.ChoicedDisableGridOnMouseDown
 
     Const SPI_SETKEYBOARDCUES = 4107
     Const SPIF_UPDATEINIFILE = 1
@@ -216,6 +219,7 @@ Public Class FrameChoiceFactor
             AddHandler Me.FChoicedFactorPanel.Grid.DragOver, AddressOf ChoicedGridOnDragOver
             AddHandler Me.FChoicedFactorPanel.Grid.DragDrop, AddressOf Me.ChoicedGridOnDragDrop
             RemoveHandler Me.FChoicedFactorPanel.Grid.MouseDown, AddressOf Me.ChoicedGridOnMouseDown
+            RemoveHandler Me.FChoicedFactorPanel.Grid.MouseDown, FDisableGridMouseDown
             AddHandler Me.FChoicedFactorPanel.Grid.MouseDown, AddressOf Me.ChoicedGridOnMouseDown
             AddHandler Me.FChoicedFactorPanel.Grid.QueryContinueDrag, AddressOf Me.ChoicedGridQueryContinueDrag
             AddHandler Me.FChoicedFactorPanel.Grid.MouseUp, AddressOf Me.ChoicedGridMouseUp
@@ -241,8 +245,8 @@ Public Class FrameChoiceFactor
             RemoveHandler Me.FChoicedFactorPanel.Grid.DragOver, AddressOf ChoicedGridOnDragOver
             RemoveHandler Me.FChoicedFactorPanel.Grid.DragDrop, AddressOf Me.ChoicedGridOnDragDrop
             RemoveHandler Me.FChoicedFactorPanel.Grid.MouseDown, AddressOf Me.ChoicedGridOnMouseDown
-            RemoveHandler Me.FChoicedFactorPanel.Grid.MouseDown, AddressOf Me.ChoicedGridOnMouseDown
-            AddHandler Me.FChoicedFactorPanel.Grid.MouseDown, AddressOf Me.ChoicedDisableGridOnMouseDown
+            RemoveHandler Me.FChoicedFactorPanel.Grid.MouseDown, FDisableGridMouseDown
+            AddHandler Me.FChoicedFactorPanel.Grid.MouseDown, FDisableGridMouseDown
             RemoveHandler Me.FChoicedFactorPanel.Grid.QueryContinueDrag, AddressOf Me.ChoicedGridQueryContinueDrag
             RemoveHandler Me.FChoicedFactorPanel.Grid.MouseUp, AddressOf Me.ChoicedGridMouseUp
             RemoveHandler Me.FChoicedFactorPanel.Grid.MouseMove, AddressOf Me.ChoicedGridOnMouseMove

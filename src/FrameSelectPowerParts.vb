@@ -404,7 +404,7 @@ Partial Public Class FrameSelectPowerParts
                     MotorFunctionObj = CType(FMotorFunctionList.Item(FunctionDataID), TMotorFunction)
                     If MotorFunctionObj.ID = FunctionID Then
                         ' FunctionIDActive 
-                        ComboBoxMotorFunction.SelectedItem = FunctionDataID
+                        ComboBoxMotorFunction.SelectedIndex = FunctionDataID
                         ComboBoxMotorFunctionChange(Nothing, New System.EventArgs())
                         FCurrentFunctionID = MotorFunctionObj.ID
                         Exit For
@@ -429,8 +429,8 @@ Partial Public Class FrameSelectPowerParts
             If IsNothing(XmlCurrentSeriesName) = False Then
                 SeriesID = Integer.Parse(XmlCurrentSeriesName.InnerText)
 
-                ' Searches the series of the function now selected in the combo; a match also sets
-                ' FCurrentSeriesID.
+                ' Searches the series of the function now selected in the combo; a match clears
+                ' FCurrentSeriesID, so that the series handler below rebuilds the lists for it.
                 For SeriesDataID = 0 To ComboBoxMotorSeries.Items.Count - 1 'Mark Select Function
                     MotorFunctionObj = CType(FMotorFunctionList.Item(ComboBoxMotorFunction.SelectedIndex), TMotorFunction)
                     MotorSeriesObj = CType(MotorFunctionObj.FMotorSeriesList.Item(SeriesDataID), TMotorSeries)
@@ -438,15 +438,15 @@ Partial Public Class FrameSelectPowerParts
                         ' Update SeriesActive 
                         ComboBoxMotorSeries.SelectedIndex = SeriesDataID
                         ' To Update SeriesObj Parameter
-                        FCurrentSeriesID = MotorSeriesObj.MotorSeriesID
+                        FCurrentSeriesID = Nothing
                         Exit For
                     End If
                 Next
 
             End If
-            ' Returns at once when FCurrentSeriesID already equals the selected series, as after a
-            ' match above. With no match, FCurrentSeriesID is still 0, so the search lists are
-            ' rebuilt for the shown series.
+            ' Returns at once when FCurrentSeriesID already equals the selected series, as when a
+            ' function change above built the lists for its first series and no saved series
+            ' matched. After a match, FCurrentSeriesID is 0, so the lists are rebuilt for that series.
             ComboBoxMotorSeriesChange(Nothing, New System.EventArgs())
 
             'Searchcode

@@ -617,6 +617,11 @@ Public Class InputPatternGrid
                     ForeBrush, Ev.CellBounds, _
                     LabelFmt)
 
+            drawButtonDown.Dispose()
+            buttonImage.Dispose()
+            ForeBrush.Dispose()
+            LabelFmt.Dispose()
+
             ' 描画済と通知
             Ev.Handled = True
         End Sub
@@ -832,7 +837,8 @@ Public Class InputPatternGrid
             Col = InfoE.ColumnIndex
 
             ' ヘッダー行チェック（行の入れ換え）
-            If Me.FDragStartRow > 0 Then
+            ' As on a press, rows above the fixed first line (and -1, outside the rows) are left out.
+            If Me.FDragStartRow > 0 And Row > 1 Then
 
                 If Me.FDragStartRow < Row Then
                     A = Me.FDragStartRow

@@ -1098,9 +1098,9 @@ Public Class InputPatternGridData
                     Dim NextSpeed As Double = TempGridValue(j, 2)
                     Dim Time As Double = TempGridValue(j, 1)
 
-                    ' Share of the entry before the crossing: PrevSpeed 10, NextSpeed -30 and Time
-                    ' 2 give 10 / 40 * 2 = 0.5, leaving 1.5 for the second part.
-                    Time = Utility.TFormater.Truncate(PrevSpeed / (Math.Abs(NextSpeed) + Math.Abs(PrevSpeed)) * Time)
+                    ' Share of the entry before the crossing: PrevSpeed 10 (or -10), NextSpeed -30
+                    ' (or 30) and Time 2 give 10 / 40 * 2 = 0.5, leaving 1.5 for the second part.
+                    Time = Utility.TFormater.Truncate(Math.Abs(PrevSpeed) / (Math.Abs(NextSpeed) + Math.Abs(PrevSpeed)) * Time)
 
                     'the first interval
                     NormalPath(k, 1) = Time
@@ -1423,8 +1423,9 @@ Public Class InputPatternGridData
                 If Rows.Contains(R) Then
                     ' Index R of the first selected entry is the data row just before the removed
                     ' block. Re-applying its position also re-evaluates the row that moved up
-                    ' behind it.
-                    SetPosition(R, FRowDataList(R).Get_(4).DisplayValue)
+                    ' behind it. Row 0 is the fixed first line, so there the moved-up row 1 is
+                    ' re-applied itself.
+                    SetPosition(Math.Max(R, 1), FRowDataList(Math.Max(R, 1)).Get_(4).DisplayValue)
                     Exit For
 
                 End If

@@ -671,9 +671,8 @@ Partial Public Class TFrameChoiceMotor
         End If
 
         Dim DisplayCondition As New FormDisplayCondition.TFormDisplayCondition
-        ' FMotorList(0) is read before the Try, so the motor list must not be empty when this
-        ' button is used.
-        DisplayCondition.DisplayCondition.IsBrushless = FMotorList(0).IsBrushless
+        ' With no motor listed, the dialog keeps its own IsBrushless.
+        If FMotorList.Count > 0 Then DisplayCondition.DisplayCondition.IsBrushless = FMotorList(0).IsBrushless
         Try
             DisplayCondition.Initialize(Query)
             DisplayCondition.DisplayCondition = FCustomDisplayCondition

@@ -804,16 +804,22 @@ L0:
   End Class
   Public Class TCursorHourGlass
     Inherits System.Windows.Forms.DataVisualization.Charting.Cursor
+    Implements IDisposable
     Private FCursor As System.Windows.Forms.Cursor
     Private FCtl As System.Windows.Forms.Control = Nothing
 
     Public Sub New(Cursor As System.Windows.Forms.Cursor, ctl As Control)
       ' The wait cursor is set both application-wide and on ctl; the cursor passed in is kept in
-      ' FCursor.
+      ' FCursor, and Dispose puts it back.
       System.Windows.Forms.Application.UseWaitCursor = True
       FCursor = Cursor
       FCtl = ctl
       ctl.Cursor = System.Windows.Forms.Cursors.WaitCursor
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+      System.Windows.Forms.Application.UseWaitCursor = False
+      FCtl.Cursor = FCursor
     End Sub
   End Class
 

@@ -1480,8 +1480,8 @@ END1:
 
             ElseIf e.KeyCode = Keys.Tab Then
                 ' Tab in the last column goes to column 1 of the next row, skipping the caption
-                ' column.
-                If CurrentCell.ColumnIndex + 1 >= ColumnCount Then
+                ' column; in the last row it goes round to row 2.
+                If CurrentCell.ColumnIndex + 1 >= ColumnCount And CurrentCell.RowIndex + 1 < RowCount Then
                     CurrentCell = Item(1, CurrentCell.RowIndex + 1)
                     e.Handled = True
                 End If

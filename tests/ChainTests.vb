@@ -186,6 +186,11 @@ Public Class ChainTests
             Grid.Focus()
             Assert.Equal(0.3 * 25 * 9.80665, Friction.DisplayValue, 6)
 
+            ' Tab in the last cell of the last row goes round to row 2.
+            Grid.CurrentCell = Grid(2, Grid.RowCount - 1)
+            Run(Grid, "TPropertyGrid_KeyDown", Grid, New KeyEventArgs(Keys.Tab))
+            Assert.Equal(2, Grid.CurrentCell.RowIndex)
+
             ' A required value left at zero fails the check behind NotInputItem.
             Assert.True(Factor(1).IsRequiredValue)
             CType(Factor(1).GetInputData(2), InputData.TInputData).DisplayValue = 0
@@ -249,6 +254,16 @@ Public Class ChainTests
             Assert.Equal(55.0, D.GetCellData(2, 4).RealValue, 6)
             Assert.Equal(0.0, D.GetCellData(3, 3).RealValue, 6)
             Assert.Equal(60.0, D.GetCellData(3, 4).RealValue, 6)
+
+            ' Reversing through zero: the crossing halves the middle row, so each move takes 0.2 s.
+            Pattern.ActionGridClearDataExecute(Nothing)
+            Edit(Speed, 1, "0.1", "-100")
+            Edit(Speed, 2, "0.2", "100")
+            Edit(Speed, 3, "0.1", "0")
+            Pattern.ComboBoxPattern.SelectedIndex = 1
+            Dim Times = {Position.GetCellData(1, 1).RealValue, Position.GetCellData(2, 1).RealValue}
+            Pattern.ActionGridClearDataExecute(Nothing)
+            Assert.Equal({0.2, 0.2}, Times)
         Finally
             LeavePattern()
         End Try
@@ -275,6 +290,12 @@ Public Class ChainTests
             Assert.Equal(50.0, Speed.GridData.GetCellData(3, 3).DisplayValue, 6)
             Run(Pattern, "Delete1ToolStripMenuItem_Click", Nothing, EventArgs.Empty)
             Assert.Equal(0.0, Speed.GridData.GetCellData(3, 1).RealValue, 6)
+            ' A drag from row 1 up into the header rows selects no header row.
+            Press(1)
+            Dim Header As Drawing.Rectangle = Speed.GetCellDisplayRectangle(0, 0, False)
+            Run(Speed, "TInputPatternGrid_MouseMove", Speed, New MouseEventArgs(MouseButtons.Left, 0, Header.X + 3, Header.Y + 3, 0))
+            Assert.DoesNotContain(0, CType(Member(Speed, "FSelectedRows"), List(Of Integer)))
+            Run(Speed, "TInputPatternGrid_MouseUp", Speed, New MouseEventArgs(MouseButtons.Left, 0, Header.X + 3, Header.Y + 3, 0))
 
             ' The unit box is shared: a unit picked in the position grid leaves the speed grid alone.
             Dim Box = CType(Member(Pattern, "ComboBoxGrid"), ComboBox)
@@ -289,6 +310,12 @@ Public Class ChainTests
             Run(Position, "ComboBoxOnChange", Box, EventArgs.Empty)
             Assert.Equal("mm/s", Speed.GridData.GetDisplayMeasure(3).Caption)
             Assert.NotEqual("mm", Position.GridData.GetDisplayMeasure(4).Caption)
+            ' Cutting the first row of the position grid leaves it empty.
+            Dim First As Drawing.Rectangle = Position.GetCellDisplayRectangle(0, 3, False)
+            Position.CurrentCell = Position(1, 3)
+            Run(Position, "TInputPatternGrid_MouseDown", Position, New MouseEventArgs(MouseButtons.Left, 1, First.X + 3, First.Y + 3, 0))
+            Run(Pattern, "Cut1ToolStripMenuItem_Click", Nothing, EventArgs.Empty)
+            Assert.Equal(0.0, Position.GridData.GetCellData(1, 1).RealValue, 6)
             Position.GridData.Initialize()
         Finally
             LeavePattern()

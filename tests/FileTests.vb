@@ -180,6 +180,17 @@ Public Class FileTests
             Assert.Null(Block.TBlockManager.GetInstance(Query()).GetFactorName("Bolt coupling"))
             P.Main.ChangeUserFactor()   ' as the dialog's FormClosed does
             Assert.Equal(Block.TBlockManager.GetInstance(Query()).GetFactorName("Coupling").ImageFile, CalcDischarge.TCalcCarryValue.Get_.GetFactor(1).ImageFile)
+
+            ' Browsing for a picture with the box empty opens the file dialog.
+            Dim Browsed As Boolean
+            CType(Member(Form, "EditDragImage"), TextBox).Text = ""
+            Answering(Sub() Run(Form, "ButtonDragImageClick", Nothing, EventArgs.Empty),
+                      Function(F)
+                          Browsed = True
+                          F.DialogResult = DialogResult.Cancel
+                          Return True
+                      End Function)
+            Assert.True(Browsed)
         Finally
             Form.Dispose()
             P.Main.LoadUserFactor()

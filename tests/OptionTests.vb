@@ -184,5 +184,18 @@ Public Class OptionTests
         Assert.Equal("https://cad.example.com/amplifier?lina=SDB20&language=en", Run(Cad, "_ModifyURLToSelectedLanguage", Member(Cad, "FAmpURL")))
         Cad.ButtonReturn.PerformClick()
         Assert.True(Search.Visible)
+
+        ' The page's state with the second function's second series comes back after Init.
+        Search.ComboBoxMotorFunction.SelectedIndex = 1
+        Pick(Search.ComboBoxMotorSeries, 1)
+        Dim Outputs = Search.ComboBoxOutput.Items.Cast(Of Object).ToArray
+        Dim Doc As New Xml.XmlDocument
+        Dim Node = CType(Doc.AppendChild(Doc.CreateElement("PowerParts")), Xml.XmlElement)
+        Search.SaveStatus(Node, Doc)
+        Search.Init()
+        Search.SetStatus(Node)
+        Assert.Equal({1, 1}, {Search.ComboBoxMotorFunction.SelectedIndex, Search.ComboBoxMotorSeries.SelectedIndex})
+        Assert.Equal(Outputs, Search.ComboBoxOutput.Items.Cast(Of Object).ToArray)
+        Search.Init()
     End Sub
 End Class
