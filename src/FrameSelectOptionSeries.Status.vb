@@ -85,7 +85,8 @@ Partial Public Class FrameSelectOptionSeries
                     MotorSeries = MotorFunction.FMotorSeriesList(i)
                     If MotorSeries.MotorSeriesID = SeriesID Then
                         Me.ComboBoxMotorSeries.SelectedIndex = i
-                        FCurrentSeriesID = MotorSeries.MotorSeriesID
+                        ' Cleared, so that the series handler below loads this series' lists and picture.
+                        FCurrentSeriesID = 0
                         Me.LabelFeature.Text = MotorSeries.MotorFeature
                         Exit For
                     End If

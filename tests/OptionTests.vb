@@ -122,6 +122,13 @@ Public Class OptionTests
         Detail.CheckBoxBatteryFolder.Checked = False
         Assert.Equal("ELK-E", Box(Detail.PanelCable, 0).PartsName)
         Assert.Equal("$101,500", Detail.PanelAllPrice.Text)
+        Dim Picture = Function()
+                          Using M As New IO.MemoryStream
+                              Series.ImageMotor.Image.Save(M, Drawing.Imaging.ImageFormat.Png)
+                              Return M.ToArray
+                          End Using
+                      End Function
+        Dim SeriesPicture = Picture()
         ' The project keeps that choice: File > Save, File > New, then the saved file's load.
         Dim FileName = IO.Path.Combine(IO.Path.GetTempPath(), "elvira-battery-box.pmb")
         SetMember(P.Main, "FConfigFileName", FileName)
@@ -130,6 +137,7 @@ Public Class OptionTests
         CType(Member(P.Main, "FXMLDocument"), Xml.XmlDocument).Load(FileName)
         IO.File.Delete(FileName)
         Assert.True(CBool(Run(P.Main, "LoadFromXML")))
+        Assert.Equal(SeriesPicture, Picture())
         Assert.False(Detail.CheckBoxBatteryFolder.Checked)
         Assert.Equal("$101,500", Detail.PanelAllPrice.Text)
         Pick(Detail.ComboBoxCableConector, 0)
